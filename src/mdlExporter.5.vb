@@ -430,4 +430,89 @@ Partial Module mdlExporter
         End If
     End Function
 
+    ''' <summary>
+    ''' Writes one .vcf file for olKontakt into VCardPath, named after the formatted name, in vCard
+    ''' 2.1, 3.0 or 4.0 as Version (2, 3, 4) says and in FileFormat's encoding. With Bilder the
+    ''' contact's first picture goes in as PHOTO. Lists the contact as row Index of ListView1.
+    ''' Returns True when the file was written; a contact without a name gives no file.
+    ''' </summary>
+    Public Function Write_VCard(ByVal Index As Integer, ByVal olKontakt As Outlook.ContactItem, ByVal Version As Integer, ByVal VCardPath As String, ByVal Bilder As Boolean, _
+                                ByVal OutputFormat As String, ByVal NamensFormat As String, ByVal Formatiere As Boolean, ByVal FileFormat As String) As Boolean
+        Dim tmpName As String = Formatiere_OutlookKontakt(olKontakt, NamensFormat)
+        Dim tmpTel As String
+        Write_VCard = False
+        If tmpName = "" Then Exit Function
+        If Len(OutputFormat) = 0 Then OutputFormat = "I (V) N"
+
+        Dim enc As Object
+        If FileFormat = "UTF-8" Then
+            enc = System.Text.Encoding.UTF8
+        ElseIf FileFormat = "Unicode" Then
+            enc = System.Text.Encoding.Unicode
+        ElseIf FileFormat = "ASCII" Then
+            enc = System.Text.Encoding.ASCII
+        Else
+            enc = System.Text.Encoding.Default
+        End If
+
+        Try
+            Using objWriter As New System.IO.StreamWriter(AddBackslash(VCardPath, "\"c) & CheckDateiname(tmpName) & ".vcf", False, enc)
+                Dim lvi As System.Windows.Forms.ListViewItem = FrmMain.ListView1.Items.Add(CStr(Index))
+                lvi.SubItems.Add(tmpName)
+
+                objWriter.WriteLine("BEGIN:VCARD")
+                objWriter.WriteLine("VERSION:" & Choose(Version - 1, "2.1", "3.0", "4.0"))
+                objWriter.WriteLine("N:" & Trim(olKontakt.LastName) & ";" & Trim(olKontakt.FirstName) & ";;;")
+                objWriter.WriteLine("FN:" & tmpName)
+                If Trim(olKontakt.CompanyName) <> "" Then objWriter.WriteLine("ORG:" & Trim(olKontakt.CompanyName))
+
+                tmpTel = Get_Telefonnumber(olKontakt.HomeTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, False)
+                If tmpTel <> "" Then objWriter.WriteLine("TEL;" & VCard_Typ(Version, "HOME,VOICE") & ":" & tmpTel)
+                lvi.SubItems.Add(tmpTel)
+                tmpTel = Get_Telefonnumber(olKontakt.HomeFaxNumber, SVorwahlenExist, OutputFormat, Formatiere, False)
+                If tmpTel <> "" Then objWriter.WriteLine("TEL;" & VCard_Typ(Version, "HOME,FAX") & ":" & tmpTel)
+                tmpTel = Get_Telefonnumber(olKontakt.BusinessTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, False)
+                If tmpTel <> "" Then objWriter.WriteLine("TEL;" & VCard_Typ(Version, "WORK,VOICE") & ":" & tmpTel)
+                lvi.SubItems.Add(tmpTel)
+                tmpTel = Get_Telefonnumber(olKontakt.BusinessFaxNumber, SVorwahlenExist, OutputFormat, Formatiere, False)
+                If tmpTel <> "" Then objWriter.WriteLine("TEL;" & VCard_Typ(Version, "WORK,FAX") & ":" & tmpTel)
+                tmpTel = Get_Telefonnumber(olKontakt.MobileTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, False)
+                If tmpTel <> "" Then objWriter.WriteLine("TEL;" & VCard_Typ(Version, "CELL") & ":" & tmpTel)
+                lvi.SubItems.Add(tmpTel)
+
+                If olKontakt.HomeAddressPostalCode <> "" Or olKontakt.HomeAddressStreet <> "" Or olKontakt.HomeAddressCity <> "" Then
+                    objWriter.WriteLine("ADR;" & VCard_Typ(Version, "HOME") & ":;;" & olKontakt.HomeAddressStreet & ";" & olKontakt.HomeAddressCity & ";;" & olKontakt.HomeAddressPostalCode & ";" & olKontakt.HomeAddressCountry)
+                End If
+                If olKontakt.BusinessAddressPostalCode <> "" Or olKontakt.BusinessAddressStreet <> "" Or olKontakt.BusinessAddressCity <> "" Then
+                    objWriter.WriteLine("ADR;" & VCard_Typ(Version, "WORK") & ":;;" & olKontakt.BusinessAddressStreet & ";" & olKontakt.BusinessAddressCity & ";;" & olKontakt.BusinessAddressPostalCode & ";" & olKontakt.BusinessAddressCountry)
+                End If
+                If ValidateEmail(Trim(olKontakt.Email1Address)) <> "" Then
+                    objWriter.WriteLine("EMAIL;" & VCard_Typ(Version, "INTERNET") & ":" & Trim(olKontakt.Email1Address))
+                End If
+
+                ' The picture is saved beside the card first; WriteBase64 then deletes it.
+                If Bilder AndAlso ExportKontaktFirstPicture(olKontakt, VCardPath, CheckDateiname(tmpName) & ".jpg") Then
+                    WriteBase64(objWriter, AddBackslash(VCardPath, "\"c) & CheckDateiname(tmpName) & ".jpg")
+                End If
+
+                objWriter.WriteLine("END:VCARD")
+            End Using
+            Write_VCard = True
+        Catch ex As Exception
+            Write_VCard = False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The type parameters of a TEL, ADR or EMAIL line: "HOME;FAX" in vCard 2.1, "TYPE=HOME,FAX"
+    ''' from 3.0 on.
+    ''' </summary>
+    Private Function VCard_Typ(ByVal Version As Integer, ByVal Typen As String) As String
+        If Version = 2 Then
+            VCard_Typ = Replace(Typen, ",", ";")
+        Else
+            VCard_Typ = "TYPE=" & Typen
+        End If
+    End Function
+
 End Module

@@ -411,6 +411,118 @@ Partial Module mdlExporter
 
     End Function
 
+    ''' <summary>
+    ''' Converts the Auerswald phone-book CSV Datei into "number;comment" lines, one per phone
+    ''' column, written beside it as auerswald_siemens.csv in FileFormat's encoding. Returns the
+    ''' lines written, 0 when refused and -1 when the file cannot be read.
+    ''' </summary>
+    Function AuerswaldCSV_to_CSV(ByVal Datei As String, ByVal NamensFormat As String, ByVal FileFormat As String) As Long
+        Dim DateiOut As String = AddBackslash(ExtractFilePath(Datei), "\"c) & "auerswald_siemens.csv"
+        Dim Eintraege As List(Of String)
+        Dim enc As System.Text.Encoding
+        If FileFormat = "UTF-8" Then
+            enc = System.Text.Encoding.UTF8
+        ElseIf FileFormat = "Unicode" Then
+            enc = System.Text.Encoding.Unicode
+        ElseIf FileFormat = "ASCII" Then
+            enc = System.Text.Encoding.ASCII
+        Else
+            enc = System.Text.Encoding.Default
+        End If
+        Try
+            Eintraege = Read_AuerswaldCSV(Datei, NamensFormat)
+            Using MyFile As New System.IO.StreamWriter(DateiOut, False, enc)
+                For Each Eintrag As String In Eintraege
+                    MyFile.WriteLine(Eintrag)
+                Next
+            End Using
+        Catch
+            MsgBox("Fehler: Datei " & vbCrLf & Datei & vbCrLf & " kann nicht geöffnet werden", vbOKOnly, PKtName)
+            Return -1
+        End Try
+        MsgBox("Daten in " & vbCrLf & DateiOut & vbCrLf & " exportiert", vbOKOnly, PKtName)
+        Return Eintraege.Count
+    End Function
+
+    ''' <summary>
+    ''' The same rows as AuerswaldCSV_to_CSV, written beside Datei as auerswald_siemens.xml, the
+    ''' Siemens speed-dial workbook: one row per number with its running speed-dial number.
+    ''' </summary>
+    Function AuerswaldCSV_to_SiemensXML(ByVal Datei As String, ByVal NamensFormat As String) As Long
+        Dim DateiOut As String = AddBackslash(ExtractFilePath(Datei), "\"c) & "auerswald_siemens.xml"
+        Dim Eintraege As List(Of String)
+        Try
+            Eintraege = Read_AuerswaldCSV(Datei, NamensFormat)
+            Using MyFile As New System.IO.StreamWriter(DateiOut, False, System.Text.Encoding.UTF8)
+                Openscape_Header(MyFile)
+                For x As Integer = 1 To Eintraege.Count
+                    Dim Teile() As String = Split(Eintraege(x - 1), ";")
+                    Openscape_Line(MyFile, x, Teile(0), Teile(1))
+                Next
+                Openscape_Footer(MyFile)
+            End Using
+        Catch
+            MsgBox("Fehler: Datei " & vbCrLf & Datei & vbCrLf & " kann nicht geöffnet werden", vbOKOnly, PKtName)
+            Return -1
+        End Try
+        MsgBox("Daten in " & vbCrLf & DateiOut & vbCrLf & " exportiert", vbOKOnly, PKtName)
+        Return Eintraege.Count
+    End Function
+
+    ''' <summary>
+    ''' Reads the Auerswald CSV: the first line is the header; in each row after it every phone
+    ''' column (number at 6, 8, 10 …, its type at the column before) goes through Get_AuerswaldData.
+    ''' A line without separator ends the read. Status counter, progress bar, trial limit and
+    ''' cancel work as in the other conversions.
+    ''' </summary>
+    Private Function Read_AuerswaldCSV(ByVal Datei As String, ByVal NamensFormat As String) As List(Of String)
+        Dim Eintraege As New List(Of String)
+        Dim LineCount As Integer = 1
+        Dim Line As Integer = 0
+        Dim LineContainer() As String
+        Dim Title As String
+        Dim Eintrag As String
+        Dim Geschrieben As Boolean
+
+        FrmMain.ToolStripStatusLabel1.Text = 0
+        Using fs As New System.IO.StreamReader(Datei, System.Text.Encoding.Default)
+            Do
+                FrmMain.Button1.Select()
+                Title = fs.ReadLine
+                If Title Is Nothing Then Exit Do
+                Title = Replace(Title, """", "")
+                If InStr(Title, ";") > 0 Then LineContainer = Split(Title, ";") Else LineContainer = Split(Title, ",")
+                If UBound(LineContainer) <= 0 Then
+                    Exit Do
+                End If
+
+                If Line > 0 Then
+                    Geschrieben = False
+                    For Welcher As Integer = 6 To UBound(LineContainer) Step 2
+                        Eintrag = Get_AuerswaldData(Welcher, LineContainer, NamensFormat)
+                        If Eintrag <> "" Then
+                            Eintraege.Add(Eintrag)
+                            Geschrieben = True
+                        End If
+                    Next
+                    If Geschrieben Then
+                        FrmMain.ToolStripStatusLabel1.Text = LineCount
+                        LineCount += 1
+                    End If
+                End If
+                Line += 1
+
+                If Trial Then
+                    If LineCount >= 20 Then Exit Do
+                End If
+                ProgressBarValue()
+
+                If CancelRunning Then Exit Do
+            Loop
+        End Using
+        Return Eintraege
+    End Function
+
 #End Region
 
 End Module

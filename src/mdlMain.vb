@@ -292,13 +292,13 @@ Module mdlMain
     End Function
 
     Public Function ExtractFileName(ByVal sFile As String)
-        ' With no backslash InStrRev returns 0, so the whole string is the file name.
-        Return Mid(sFile, InStrRev(sFile, "\") + 1)
+        ' Splits at the last "\" or "/"; with neither the whole string is the file name.
+        Return Mid(sFile, Math.Max(InStrRev(sFile, "\"), InStrRev(sFile, "/")) + 1)
     End Function
 
     Public Function ExtractFilePath(ByVal sFile As String)
-        ' The path keeps its trailing backslash; with no backslash the result is "".
-        Return Mid(sFile, 1, InStrRev(sFile, "\"))
+        ' The path keeps its trailing "\" or "/"; with neither the result is "".
+        Return Mid(sFile, 1, Math.Max(InStrRev(sFile, "\"), InStrRev(sFile, "/")))
     End Function
 
     Public Function File_Exist(ByVal Dateiname As String) As Boolean
@@ -347,6 +347,28 @@ Module mdlMain
         Get_InI = Test.WertLesen(lpAppName, lpKeyName, LPDefault, 1024)
 
     End Function
+
+    ''' <summary>
+    ''' Reads the settings the exporters use from the INI file, section PKtName, under the names of
+    ''' their variables. A missing entry keeps the variable's value or its default.
+    ''' </summary>
+    Public Sub Lese_Einstellungen()
+        Extension1 = Get_InI(PKtName, "Extension1", " (PT)")
+        Extension2 = Get_InI(PKtName, "Extension2", " (BT)")
+        Extension3 = Get_InI(PKtName, "Extension3", " (BT2)")
+        Extension4 = Get_InI(PKtName, "Extension4", " (HT)")
+        Extension5 = Get_InI(PKtName, "Extension5", " (HT2)")
+        Extension6 = Get_InI(PKtName, "Extension6", " (MT)")
+        Extension7 = Get_InI(PKtName, "Extension7", " (CT)")
+        Extension8 = Get_InI(PKtName, "Extension8", " (OT)")
+        conCountrycode = Get_InI(PKtName, "conCountrycode", conCountrycode)
+        conAreaNr = Get_InI(PKtName, "conAreaNr", conAreaNr)
+        conLine = Get_InI(PKtName, "conLine", conLine)
+        Amtskennziffer = Get_InI(PKtName, "Amtskennziffer", Amtskennziffer)
+        DatabaseName = Get_InI(PKtName, "DatabaseName", AddBackslash(Application.StartupPath, "\"c) & "vorwahlen.mdb")
+        MyVorwahlDatabaseConnect = Create_Connection()
+        SVorwahlenExist = DbTableExists("sVorwahlen")
+    End Sub
 
     Public Function Get_InI_Master(lpAppName As String, lpKeyName As String, LPDefault As String) As String
         Dim Test As INIDatei

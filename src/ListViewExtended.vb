@@ -1,0 +1,14 @@
+''' <summary>
+''' The list of the main window: a ListView that shows its rows in columns.
+''' </summary>
+Public Class ListViewExtended
+    Inherits ListView
+
+    Public Sub New()
+        View = View.Details
+        FullRowSelect = True
+        GridLines = True
+        DoubleBuffered = True
+    End Sub
+
+End Class
