@@ -34,11 +34,11 @@ Partial Public Class FrmMain
         Dim nFieldsCount As Integer
 
         ' A row is imported only when nrecords is above 0 before its increment. A start of 0
-        ' therefore skips one leading row, and a start of -1 skips two.
+        ' therefore skips the header row, and a start of 1 skips none.
         If frm.CheckBox1.Checked Then
             nrecords = 0
         Else
-            nrecords = -1
+            nrecords = 1
         End If
 
         Dim Delimiter As String = frm.cmbDelimiter.Text
@@ -126,7 +126,7 @@ Partial Public Class FrmMain
         If frm.CheckBox1.Checked Then
             nrecords = 0
         Else
-            nrecords = -1
+            nrecords = 1
         End If
 
         Dim Delimiter As String = frm.cmbDelimiter.Text
@@ -202,7 +202,7 @@ Partial Public Class FrmMain
         If frm.CheckBox1.Checked Then
             nrecords = 0
         Else
-            nrecords = -1
+            nrecords = 1
         End If
 
         Dim Delimiter As String = frm.cmbDelimiter.Text
@@ -278,7 +278,7 @@ Partial Public Class FrmMain
         If frm.CheckBox1.Checked Then
             nrecords = 0
         Else
-            nrecords = -1
+            nrecords = 1
         End If
 
         Dim Delimiter As String = frm.cmbDelimiter.Text

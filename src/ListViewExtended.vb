@@ -8,7 +8,6 @@ Public Class ListViewExtended
         View = View.Details
         FullRowSelect = True
         GridLines = True
-        DoubleBuffered = True
     End Sub
 
 End Class

@@ -330,7 +330,6 @@ Partial Module mdlExporter
         Catch tmp_Ex As Exception
             CSV_To_MyPortalSmart = -1
             MsgBox("Fehler: Datei " & vbCrLf & tmp_Dateiname & vbCrLf & " kann nicht geöffnet werden", vbOKOnly, PKtName)
-            Exit Function
         End Try
         frmMain.Button1.Text = "&Export"
         Running = False
@@ -508,7 +507,6 @@ Partial Module mdlExporter
         Catch tmp_Ex As Exception
             CSV_To_OpenScape = -1
             MsgBox("Fehler: Datei " & vbCrLf & tmp_Dateiname & vbCrLf & " kann nicht geöffnet werden", vbOKOnly, PKtName)
-            Exit Function
         End Try
         frmMain.Button1.Text = "&Export"
         Running = False

@@ -367,7 +367,8 @@ Module mdlMain
         Amtskennziffer = Get_InI(PKtName, "Amtskennziffer", Amtskennziffer)
         DatabaseName = Get_InI(PKtName, "DatabaseName", AddBackslash(Application.StartupPath, "\"c) & "vorwahlen.mdb")
         MyVorwahlDatabaseConnect = Create_Connection()
-        SVorwahlenExist = DbTableExists("sVorwahlen")
+        ' Without the database file there is nothing to open.
+        SVorwahlenExist = MyVorwahlDatabaseConnect <> "" AndAlso DbTableExists("sVorwahlen")
     End Sub
 
     Public Function Get_InI_Master(lpAppName As String, lpKeyName As String, LPDefault As String) As String

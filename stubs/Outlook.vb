@@ -363,6 +363,7 @@ Namespace Microsoft.Office.Interop.Outlook
     ' an <Attachment FileName="..."> child holding the file's bytes in Base64.
     Friend Module Store
         Private Folder As ContactsFolder
+        Private LoadedFrom As String
 
         Friend ReadOnly Property FileName As String
             Get
@@ -374,7 +375,11 @@ Namespace Microsoft.Office.Interop.Outlook
 
         Friend ReadOnly Property Contacts As ContactsFolder
             Get
-                If Folder Is Nothing Then Folder = Read()
+                ' The folder belongs to its file: another file (a changed OUTLOOK_STUB_STORE) is read anew.
+                If Folder Is Nothing OrElse LoadedFrom <> FileName Then
+                    LoadedFrom = FileName
+                    Folder = Read()
+                End If
                 Return Folder
             End Get
         End Property
