@@ -1170,9 +1170,12 @@ Partial Public Class FrmMain
         Dim sFile As String = Select_CSV_Datei()
         If sFile = "" Then Exit Sub
 
-        Using Leser As New IO.StreamReader(sFile, System.Text.Encoding.Default, True)
-            FrmFields.Kopfzeile = Leser.ReadLine()
-        End Using
+        ' A file that cannot be read is reported by the Read_File_* below.
+        If File_Exist(sFile) Then
+            Using Leser As New IO.StreamReader(sFile, System.Text.Encoding.Default, True)
+                FrmFields.Kopfzeile = Leser.ReadLine()
+            End Using
+        End If
         If FrmFields.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         Dim olKontaktordner As Outlook.MAPIFolder = Get_Kontaktordner()

@@ -16,23 +16,25 @@ Public Module Programm
     Public ReadOnly Dateien As New Queue(Of String)
     ''' <summary>What the next input boxes get.</summary>
     Public ReadOnly Eingaben As New Queue(Of String)
-    ''' <summary>Fills FrmFields before its OK is clicked; Nothing clicks Abbrechen.</summary>
-    Public Felder As Action(Of FrmFields)
+    ''' <summary>Answers the program's own dialogs (FrmFields, the order form); Nothing cancels them.</summary>
+    Public Dialog As Action(Of Form)
 
     ''' <summary>
-    ''' The main window as the program starts it (FrmMain's default instance), with a new contacts
-    ''' store, a new Documents folder and the exporters' state reset.
+    ''' A new start of the main window (FrmMain's default instance) with no saved settings and a
+    ''' new contacts store.
     ''' </summary>
     Public Function Start() As FrmMain
         Environment.SetEnvironmentVariable("OUTLOOK_STUB_STORE", Path.Combine(NeuerOrdner(), "contacts.xml"))
         Meldungen.Clear()
         Dateien.Clear()
         Eingaben.Clear()
-        Felder = Nothing
+        Dialog = Nothing
         mdlMain.Running = False
         mdlExporter.CancelRunning = False
+        File.Delete(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "OutlookExporter", "OutlookKontakteExporter.ini"))
+        Global.OutlookKontakteExporter.My.MyProject.Forms.FrmMain = Nothing
         Dim f As FrmMain = Global.OutlookKontakteExporter.My.MyProject.Forms.FrmMain
-        If Not f.Visible Then f.Show()
+        f.Show()
         Application.DoEvents()
         Return f
     End Function
@@ -84,12 +86,11 @@ Public Module Programm
             If TypeOf f Is FrmMessage Then
                 Meldungen.Add(CType(f, FrmMessage).lblmsg.Text)
                 CType(f, FrmMessage).btnaction.PerformClick()
-            ElseIf TypeOf f Is FrmFields Then
-                If Felder Is Nothing Then
-                    CType(f, FrmFields).btnCancel.PerformClick()
+            ElseIf TypeOf f Is FrmFields OrElse TypeOf f Is FrmSerienNummerAnfordern Then
+                If Dialog Is Nothing Then
+                    CType(f.CancelButton, Button).PerformClick()
                 Else
-                    Felder(CType(f, FrmFields))
-                    CType(f, FrmFields).btnOK.PerformClick()
+                    Dialog(f)
                 End If
             ElseIf f.GetType().Name = "MessageBoxForm" Then
                 Meldungen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
@@ -117,3 +118,18 @@ Public Module Programm
     End Function
 
 End Module
+
+''' <summary>
+''' All tests share the one main window; after the last test its windows are disposed, since Mono
+''' cannot free a window's buffer in a finalizer at exit.
+''' </summary>
+<CollectionDefinition("Programm")>
+Public Class ProgrammFenster
+    Implements ICollectionFixture(Of ProgrammFenster), IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+    End Sub
+End Class
