@@ -36,8 +36,7 @@ Public Class FrmFields
             Spalten = Split(Zeile, ",")
         End If
 
-        For i As Integer = 1 To 39
-            Dim Feld As ComboBox = CType(Me.Controls("ComboBox" & i), ComboBox)
+        For Each Feld As ComboBox In Me.Controls.OfType(Of ComboBox)().Where(Function(c) c IsNot cmbDelimiter)
             Feld.Items.Clear()
             Feld.Items.Add("Bitte wählen")
             Feld.Items.AddRange(Spalten)

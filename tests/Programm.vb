@@ -33,6 +33,7 @@ Public Module Programm
         mdlExporter.CancelRunning = False
         File.Delete(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "OutlookExporter", "OutlookKontakteExporter.ini"))
         Global.OutlookKontakteExporter.My.MyProject.Forms.FrmMain = Nothing
+        Global.OutlookKontakteExporter.My.MyProject.Forms.FrmFields = Nothing
         Dim f As FrmMain = Global.OutlookKontakteExporter.My.MyProject.Forms.FrmMain
         f.Show()
         Application.DoEvents()
@@ -63,6 +64,18 @@ Public Module Programm
         c.Email1Address = EMail
         c.Save()
         Return c
+    End Function
+
+    ''' <summary>A user's click on a control that has no PerformClick.</summary>
+    Public Sub Klick(c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A file of the test's own in a new folder.</summary>
+    Public Function Datei(Name As String, ParamArray Zeilen() As String) As String
+        Dim Pfad As String = Path.Combine(NeuerOrdner(), Name)
+        File.WriteAllLines(Pfad, Zeilen)
+        Return Pfad
     End Function
 
     ''' <summary>The contacts saved in the stand-in's store.</summary>
