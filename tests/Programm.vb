@@ -20,8 +20,8 @@ Public Module Programm
     Public Dialog As Action(Of Form)
 
     ''' <summary>
-    ''' A new start of the main window (FrmMain's default instance) with no saved settings and a
-    ''' new contacts store.
+    ''' A new start of the main window (FrmMain's default instance) with no saved settings, no
+    ''' exported files and a new contacts store.
     ''' </summary>
     Public Function Start() As FrmMain
         Environment.SetEnvironmentVariable("OUTLOOK_STUB_STORE", Path.Combine(NeuerOrdner(), "contacts.xml"))
@@ -32,6 +32,7 @@ Public Module Programm
         mdlMain.Running = False
         mdlExporter.CancelRunning = False
         File.Delete(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "OutlookExporter", "OutlookKontakteExporter.ini"))
+        If Directory.Exists(Exportordner) Then Directory.Delete(Exportordner, True)
         Global.OutlookKontakteExporter.My.MyProject.Forms.FrmMain = Nothing
         Global.OutlookKontakteExporter.My.MyProject.Forms.FrmFields = Nothing
         Dim f As FrmMain = Global.OutlookKontakteExporter.My.MyProject.Forms.FrmMain
