@@ -500,6 +500,7 @@ Partial Module mdlExporter
                 End If
             Loop While Not tmpstr_Dataset Is Nothing
             sr.Close()
+            Openscape_Footer(tmp_myStreamWriter)
             tmp_myStreamWriter.Close()
             ' Counts source data rows read plus one, not written entries.
             CSV_To_OpenScape = tmp_Linecounter

@@ -87,6 +87,7 @@ Public Module Programm
     ''' <summary>Runs Aktion while a timer answers the modal windows it opens.</summary>
     Public Sub Beantwortet(Aktion As Action)
         Using t As New Timer With {.Interval = 30}
+            Beschaeftigt = False
             AddHandler t.Tick, AddressOf Antworten
             t.Start()
             Aktion()
@@ -94,37 +95,48 @@ Public Module Programm
         End Using
     End Sub
 
+    Private Beschaeftigt As Boolean
+
+    ' The answer runs after the tick has returned, so that a window it opens gets its own answer.
     Private Sub Antworten(sender As Object, e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If Not f.Visible OrElse Not f.Modal Then Continue For
-            If TypeOf f Is FrmMessage Then
-                Meldungen.Add(CType(f, FrmMessage).lblmsg.Text)
-                CType(f, FrmMessage).btnaction.PerformClick()
-            ElseIf TypeOf f Is FrmFields OrElse TypeOf f Is FrmSerienNummerAnfordern Then
-                If Dialog Is Nothing Then
-                    CType(f.CancelButton, Button).PerformClick()
-                Else
-                    Dialog(f)
-                End If
-            ElseIf f.GetType().Name = "MessageBoxForm" Then
-                Meldungen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                f.Close()
-            ElseIf Alle(Of ComboBox)(f).Any(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown) Then
-                ' A file dialog: its file name box takes the whole path.
-                Dim Datei As String = If(Dateien.Count > 0, Dateien.Dequeue(), "")
-                If Datei = "" Then
-                    f.Close()
-                Else
-                    Alle(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Datei
-                    CType(f.AcceptButton, Button).PerformClick()
-                End If
-            ElseIf Alle(Of TextBox)(f).Any() AndAlso Eingaben.Count > 0 Then
-                Alle(Of TextBox)(f).First().Text = Eingaben.Dequeue()
-                CType(f.AcceptButton, Button).PerformClick()
+        If Beschaeftigt Then Return
+        Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(o) o.Visible AndAlso o.Modal)
+        If f Is Nothing Then Return
+        Beschaeftigt = True
+        f.BeginInvoke(New Action(Sub()
+                                     Beschaeftigt = False
+                                     Beantworte(f)
+                                 End Sub))
+    End Sub
+
+    Private Sub Beantworte(f As Form)
+        If TypeOf f Is FrmMessage Then
+            Meldungen.Add(CType(f, FrmMessage).lblmsg.Text)
+            CType(f, FrmMessage).btnaction.PerformClick()
+        ElseIf TypeOf f Is FrmFields OrElse TypeOf f Is FrmSerienNummerAnfordern Then
+            If Dialog Is Nothing Then
+                CType(f.CancelButton, Button).PerformClick()
             Else
-                f.Close()
+                Dialog(f)
             End If
-        Next
+        ElseIf f.GetType().Name = "MessageBoxForm" Then
+            Meldungen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+            f.Close()
+        ElseIf Alle(Of ComboBox)(f).Any(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown) Then
+            ' A file dialog: its file name box takes the whole path.
+            Dim Datei As String = If(Dateien.Count > 0, Dateien.Dequeue(), "")
+            If Datei = "" Then
+                f.Close()
+            Else
+                Alle(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Datei
+                CType(f.AcceptButton, Button).PerformClick()
+            End If
+        ElseIf Alle(Of TextBox)(f).Any() AndAlso Eingaben.Count > 0 Then
+            Alle(Of TextBox)(f).First().Text = Eingaben.Dequeue()
+            CType(f.AcceptButton, Button).PerformClick()
+        Else
+            f.Close()
+        End If
     End Sub
 
     Private Function Alle(Of T As Control)(c As Control) As IEnumerable(Of T)
