@@ -297,8 +297,8 @@ Public Module SendMail
     Public Sub SendOutlookMail(Betreff As String, Bodytext As String, Optional Mykey As String = "", Optional Anhang As String = "", Optional Empfaenger As String = "info@vendor.example", Optional CCEmpfaenger As String = "")
 
         ' The request code goes to the clipboard first, so the user can paste it whichever path
-        ' below is taken.
-        My.Computer.Clipboard.SetText(Mykey)
+        ' below is taken. An empty code (no disk serial could be read) has nothing to copy.
+        If Mykey <> "" Then My.Computer.Clipboard.SetText(Mykey)
 
         Dim Text As String = ""
 
@@ -321,7 +321,7 @@ Public Module SendMail
             If cnt > 0 Then
 
                 WriteAndOpenInNotepad(Text)
-                My.Computer.Clipboard.SetText(Mykey)
+                If Mykey <> "" Then My.Computer.Clipboard.SetText(Mykey)
                 Return
 
             Else
@@ -360,7 +360,7 @@ Public Module SendMail
             ' Any failure while checking or starting processes falls back to showing the order
             ' text in Notepad.
             WriteAndOpenInNotepad(Text)
-            My.Computer.Clipboard.SetText(Mykey)
+            If Mykey <> "" Then My.Computer.Clipboard.SetText(Mykey)
 
         End Try
 
