@@ -444,19 +444,8 @@ Partial Module mdlExporter
         If tmpName = "" Then Exit Function
         If Len(OutputFormat) = 0 Then OutputFormat = "I (V) N"
 
-        Dim enc As Object
-        If FileFormat = "UTF-8" Then
-            enc = System.Text.Encoding.UTF8
-        ElseIf FileFormat = "Unicode" Then
-            enc = System.Text.Encoding.Unicode
-        ElseIf FileFormat = "ASCII" Then
-            enc = System.Text.Encoding.ASCII
-        Else
-            enc = System.Text.Encoding.Default
-        End If
-
         Try
-            Using objWriter As New System.IO.StreamWriter(AddBackslash(VCardPath, "\"c) & CheckDateiname(tmpName) & ".vcf", False, enc)
+            Using objWriter As New System.IO.StreamWriter(AddBackslash(VCardPath, "\"c) & CheckDateiname(tmpName) & ".vcf", False, Get_FileEncoding(FileFormat))
                 Dim lvi As System.Windows.Forms.ListViewItem = FrmMain.ListView1.Items.Add(CStr(Index))
                 lvi.SubItems.Add(tmpName)
 

@@ -419,19 +419,9 @@ Partial Module mdlExporter
     Function AuerswaldCSV_to_CSV(ByVal Datei As String, ByVal NamensFormat As String, ByVal FileFormat As String) As Long
         Dim DateiOut As String = AddBackslash(ExtractFilePath(Datei), "\"c) & "auerswald_siemens.csv"
         Dim Eintraege As List(Of String)
-        Dim enc As System.Text.Encoding
-        If FileFormat = "UTF-8" Then
-            enc = System.Text.Encoding.UTF8
-        ElseIf FileFormat = "Unicode" Then
-            enc = System.Text.Encoding.Unicode
-        ElseIf FileFormat = "ASCII" Then
-            enc = System.Text.Encoding.ASCII
-        Else
-            enc = System.Text.Encoding.Default
-        End If
         Try
             Eintraege = Read_AuerswaldCSV(Datei, NamensFormat)
-            Using MyFile As New System.IO.StreamWriter(DateiOut, False, enc)
+            Using MyFile As New System.IO.StreamWriter(DateiOut, False, Get_FileEncoding(FileFormat))
                 For Each Eintrag As String In Eintraege
                     MyFile.WriteLine(Eintrag)
                 Next
@@ -467,6 +457,22 @@ Partial Module mdlExporter
         End Try
         MsgBox("Daten in " & vbCrLf & DateiOut & vbCrLf & " exportiert", vbOKOnly, PKtName)
         Return Eintraege.Count
+    End Function
+
+    ''' <summary>
+    ''' The encoding a file format of the main window names, as the exporters choose it: any name
+    ''' other than UTF-8, Unicode and ASCII means the system code page.
+    ''' </summary>
+    Private Function Get_FileEncoding(ByVal FileFormat As String) As System.Text.Encoding
+        If FileFormat = "UTF-8" Then
+            Return System.Text.Encoding.UTF8
+        ElseIf FileFormat = "Unicode" Then
+            Return System.Text.Encoding.Unicode
+        ElseIf FileFormat = "ASCII" Then
+            Return System.Text.Encoding.ASCII
+        Else
+            Return System.Text.Encoding.Default
+        End If
     End Function
 
     ''' <summary>

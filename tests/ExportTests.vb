@@ -118,6 +118,15 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub Lese_Outlook_Kontakte_fuellt_nur_die_Liste()
+        Dim f As FrmMain = Start()
+        Kontakt("Anna", "Berg", Geschaeftlich:="030 1234567")
+        Klick(f.Button2)
+        Assert.Equal({"1", "Anna Berg", "", "030 1234567"}, f.ListView1.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Take(4).Select(Function(z) z.Text))
+        Assert.False(Directory.Exists(Exportordner))
+    End Sub
+
+    <Fact>
     Public Sub CreateTelefonNumber_teilt_nach_Vorwahl()
         Assert.Equal("+49 (7111) 234567", mdlExporter.CreateTelefonNumber("+49 711 1234567", False, "I (V) N"))
         Assert.Equal("+49 (3012) 3456", mdlExporter.CreateTelefonNumber("0049 30 123456", False, "I (V) N"))
