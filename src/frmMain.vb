@@ -937,7 +937,8 @@ Partial Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' Stores the state of "mit Bilder" as Settings/MitBilder, which Outlook_To_VCARDS reads.
+    ''' Stores the state of "mit Bilder" as Settings/MitBilder, which Outlook_To_VCARDS reads; also
+    ''' when Load_Defaults sets the box, at the start and on choosing a type.
     ''' </summary>
     Private Sub CheckBox3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox3.Click
         Write_INI("Settings", "MitBilder", If(CheckBox3.Checked, "1", "0"))
@@ -971,6 +972,7 @@ Partial Public Class FrmMain
         CheckBox1.Checked = Get_InI(PKtName, "FormatiereNummer" & MyValue, If(CheckBox1.Checked, "1", "0")) = "1"
         CheckBox2.Checked = Get_InI(PKtName, "OutlookSelect", If(CheckBox2.Checked, "1", "0")) = "1"
         CheckBox3.Checked = Get_InI(PKtName, "WithPicture" & MyValue, If(CheckBox3.Checked, "1", "0")) = "1"
+        CheckBox3_Click(Me, EventArgs.Empty)
         CheckBox4.Checked = Get_InI(PKtName, "AddZero" & MyValue, If(CheckBox4.Checked, "1", "0")) = "1"
     End Sub
 

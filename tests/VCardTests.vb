@@ -40,9 +40,7 @@ Public Class VCardTests
         Anna.Attachments.Add(Bild())
         Anna.Save()
 
-        ' "mit Bilder" is checked at the start; two clicks store it as on.
-        Klick(f.CheckBox3)
-        Klick(f.CheckBox3)
+        ' "mit Bilder" is checked at the start, without a click.
         Assert.True(f.CheckBox3.Checked)
         Beantwortet(Sub() f.ExportiereVCardVersion3ToolStripMenuItem.PerformClick())
         Dim Text As String = File.ReadAllText(VCardDatei(3, "Anna Berg"))
@@ -54,6 +52,14 @@ Public Class VCardTests
         Beantwortet(Sub() f.ExportiereVCardVersion3ToolStripMenuItem.PerformClick())
         Assert.DoesNotContain("PHOTO", File.ReadAllText(VCardDatei(3, "Anna Berg")))
         Assert.False(File.Exists(Path.Combine(Exportordner, "VCard3", "Anna Berg.jpg")))
+
+        ' A type whose saved WithPicture is 0 clears the box, and the cards follow it.
+        Klick(f.PictureBox2)
+        mdlMain.Write_INI(mdlMain.PKtName, "WithPictureRadioButton2", "0")
+        f.RadioButton2.Checked = True
+        Assert.False(f.CheckBox3.Checked)
+        Beantwortet(Sub() f.ExportiereVCardVersion3ToolStripMenuItem.PerformClick())
+        Assert.DoesNotContain("PHOTO", File.ReadAllText(VCardDatei(3, "Anna Berg")))
     End Sub
 
     <Fact>
