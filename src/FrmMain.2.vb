@@ -44,10 +44,11 @@ Partial Public Class FrmMain
         Dim Delimiter As String = frm.cmbDelimiter.Text
 
         'ASCII Format
+        Dim file As StreamReader = Nothing
         Try
             ' With this encoding, bytes above 127 decode to "?". A byte order mark at the start of
             ' the file still takes precedence over it.
-            Dim file As StreamReader = New StreamReader(FilePath, Encoding.ASCII)
+            file = New StreamReader(FilePath, Encoding.ASCII)
 
             Do
                 Button1.Select()
@@ -106,6 +107,7 @@ Partial Public Class FrmMain
             ' Exceptions raised inside the loop also end up here, so the count of rows already
             ' imported is not returned.
             Read_File_ASCII = -1
+            If file IsNot Nothing Then file.Close()
             MsgBox("Fehler: Datei " & vbCrLf & FilePath & vbCrLf & " kann nicht geöffnet werden", MsgBoxStyle.OkOnly, PKtName)
         End Try
 
@@ -132,9 +134,10 @@ Partial Public Class FrmMain
         Dim Delimiter As String = frm.cmbDelimiter.Text
 
         'ANSI Format
+        Dim file As StreamReader = Nothing
         Try
             ' A byte order mark in the file overrides Encoding.Default.
-            Dim file As StreamReader = New StreamReader(FilePath, Encoding.Default)
+            file = New StreamReader(FilePath, Encoding.Default)
 
             Do
                 Button1.Select()
@@ -183,6 +186,7 @@ Partial Public Class FrmMain
 
         Catch ex As Exception
             Read_File_Default = -1
+            If file IsNot Nothing Then file.Close()
             MsgBox("Fehler: Datei " & vbCrLf & FilePath & vbCrLf & " kann nicht geöffnet werden", MsgBoxStyle.OkOnly, PKtName)
         End Try
 
@@ -208,8 +212,9 @@ Partial Public Class FrmMain
         Dim Delimiter As String = frm.cmbDelimiter.Text
 
         'Unicode Format
+        Dim file As StreamReader = Nothing
         Try
-            Dim file As StreamReader = New StreamReader(FilePath, Encoding.Unicode)
+            file = New StreamReader(FilePath, Encoding.Unicode)
 
             Do
                 Button1.Select()
@@ -258,6 +263,7 @@ Partial Public Class FrmMain
 
         Catch ex As Exception
             Read_File_Unicode = -1
+            If file IsNot Nothing Then file.Close()
             MsgBox("Fehler: Datei " & vbCrLf & FilePath & vbCrLf & " kann nicht geöffnet werden", MsgBoxStyle.OkOnly, PKtName)
         End Try
 
@@ -284,8 +290,9 @@ Partial Public Class FrmMain
         Dim Delimiter As String = frm.cmbDelimiter.Text
 
         'UTF-8 Format
+        Dim file As StreamReader = Nothing
         Try
-            Dim file As StreamReader = New StreamReader(FilePath, Encoding.UTF8)
+            file = New StreamReader(FilePath, Encoding.UTF8)
 
             Do
                 Button1.Select()
@@ -335,6 +342,7 @@ Partial Public Class FrmMain
 
         Catch ex As Exception
             Read_File_UTF8 = -1
+            If file IsNot Nothing Then file.Close()
             MsgBox("Fehler: Datei " & vbCrLf & FilePath & vbCrLf & " kann nicht geöffnet werden", MsgBoxStyle.OkOnly, PKtName)
         End Try
 

@@ -222,20 +222,20 @@ Module mdlDatabase
                         If Not IsDate(Wert) Then Exit While
                     End While
                     If IsDate(Wert) Then
-                        F.Value = Format(Convert.ToString(CDate(Wert)), "dd.mm.yyyy")
-                        E = Format(Convert.ToString(CDate(Wert)), "dd.mm.yyyy")
+                        F.Value = Format(CDate(Wert), "dd.MM.yyyy")
+                        E = Format(CDate(Wert), "dd.MM.yyyy")
                     Else
                         F.Value = ""
                         E = ""
                     End If
                 Else
-                    F.Value = New IntPtr
+                    F.Value = DBNull.Value
                     E = ""
                 End If
             ElseIf (T = 203) Then
 
                 If Wert = "" Then
-                    F.Value = New IntPtr
+                    F.Value = DBNull.Value
                     E = ""
                 Else
                     F.Value = Wert
@@ -248,13 +248,13 @@ Module mdlDatabase
                 ' The length is turned into text before the comparison, so this is true only for
                 ' an empty string.
                 If Trim((Convert.ToString(Wert).Length)) = 0 Then
-                    F.Value = New IntPtr
+                    F.Value = DBNull.Value
                     E = ""
                 ElseIf Wert = " " Then
                     F.Value = " "
                     E = F.Value
                 ElseIf Trim(Convert.ToString(Wert)) = "" Then
-                    F.Value = New IntPtr
+                    F.Value = DBNull.Value
                     E = F.Value
                 Else
                     F.Value = Wert
@@ -266,7 +266,7 @@ Module mdlDatabase
 
                 If Trim((Convert.ToString(Wert).Length)) = 0 Then
 
-                    F.Value = New IntPtr
+                    F.Value = DBNull.Value
 
                     E = ""
 
@@ -282,7 +282,7 @@ Module mdlDatabase
                 ElseIf Trim(Convert.ToString(Wert)) = "" Then
 
 
-                    F.Value = New IntPtr
+                    F.Value = DBNull.Value
 
                     E = F.Value
 
@@ -304,13 +304,13 @@ Module mdlDatabase
 
 
                 If Trim((Convert.ToString(Wert).Length)) = 0 Then
-                    F.Value = New IntPtr
+                    F.Value = DBNull.Value
                     E = ""
                 ElseIf Wert = " " Then
                     F.Value = " "
                     E = F.Value
                 ElseIf Trim(Convert.ToString(Wert)) = "" Then
-                    F.Value = New IntPtr
+                    F.Value = DBNull.Value
                     E = F.Value
                 Else
                     F.Value = Trim(Left(Convert.ToString(Wert), F.DefinedSize))
@@ -428,12 +428,14 @@ Module mdlDatabase
             myCmd.ExecuteScalar()
 
             myDBconn.Close()
+            myCmd.Dispose()
 
             Return True
 
         Catch ex As Exception
 
             myDBconn.Close()
+            myCmd.Dispose()
 
             Return False
 

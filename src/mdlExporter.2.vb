@@ -105,7 +105,7 @@ Partial Module mdlExporter
                         tmp_phone_business = Replace(tmp_phone_business, "+", "00")
                         tmp_phone_business2 = Replace(tmp_phone_business2, "+", "00")
                         tmp_phone_mobile = Replace(tmp_phone_mobile, "+", "00")
-                        tmp_phone_private = Replace(tmp_phone_mobile, "+", "00")
+                        tmp_phone_private = Replace(tmp_phone_private, "+", "00")
 
                         tmp_title = ""
 
@@ -121,9 +121,9 @@ Partial Module mdlExporter
                         If tmp_phone_mobile <> "" Or tmp_phone_business <> "" Or tmp_phone_business2 <> "" Then
                             tmp_ZeileOut = """" & tmp_customer_id & ""","
                             tmp_ZeileOut = tmp_ZeileOut & """" & tmp_phone_business & ""","
+                            tmp_ZeileOut = tmp_ZeileOut & """" & tmp_phone_business2 & ""","
                             tmp_ZeileOut &= """"","
                             tmp_ZeileOut = tmp_ZeileOut & """" & tmp_phone_mobile & ""","
-                            tmp_ZeileOut = tmp_ZeileOut & """" & tmp_phone_business2 & ""","
                             tmp_ZeileOut = tmp_ZeileOut & """" & tmp_title & ""","
                             tmp_ZeileOut = tmp_ZeileOut & """" & tmp_firstname & ""","
                             tmp_ZeileOut = tmp_ZeileOut & """" & tmp_lastname & ""","
@@ -147,15 +147,13 @@ Partial Module mdlExporter
                 End While
             End Using
         Catch tmp_Ex As Exception
-            ' Closing releases the partial output file. The footer is written only on the
-            ' successful path.
+            ' Closing releases the partial output file.
             CSV_To_Leib = -1
             tmp_myCsvFileWriter.Close()
             MsgBox("Fehler: Datei " & vbCrLf & ImportDatei & vbCrLf & " kann nicht geöffnet werden", vbOKOnly, PKtName)
             Exit Function
         End Try
 
-        Openscape_Footer(tmp_myCsvFileWriter)
         tmp_myCsvFileWriter.Close()
 
         ' tmp_Dateinummer starts at 1 and rises for every row read without a malformed-line error,
@@ -245,8 +243,9 @@ Partial Module mdlExporter
         CancelRunning = False
         tmpstr_SourceSeperator = ";"
 
+        Dim sr As StreamReader = Nothing
         Try
-            Dim sr As StreamReader = New StreamReader(tmp_Dateiname, Encoding.Default)
+            sr = New StreamReader(tmp_Dateiname, Encoding.Default)
             Do
                 frmMain.Button1.Select()
                 tmpstr_Dataset = sr.ReadLine()
@@ -289,8 +288,8 @@ Partial Module mdlExporter
                             ' into the next column, cut to 16 characters.
                             tmpstr_myline = tmpstr_myline & ";" & MyLeft(Trim(MyFiles(3).ToString & " " & MyFiles(4).ToString), 16)
                             tmpstr_myline = tmpstr_myline & ";" & tmpstr_Telefonnummer_geschäftlich
-                            tmpstr_myline = tmpstr_myline & ";" & tmpstr_Telefonnummer_privat
                             tmpstr_myline = tmpstr_myline & ";" & tmpstr_Telefonnummer_mobil
+                            tmpstr_myline = tmpstr_myline & ";" & tmpstr_Telefonnummer_privat
                             tmpstr_myline = tmpstr_myline & ";" & Trim(MyFiles(6).ToString)
 
                             tmp_myStreamWriter.WriteLine(tmpstr_myline)
@@ -329,6 +328,8 @@ Partial Module mdlExporter
             MsgBox("Daten in " & vbCrLf & DateiOut & vbCrLf & " exportiert", vbOKOnly, PKtName)
         Catch tmp_Ex As Exception
             CSV_To_MyPortalSmart = -1
+            If sr IsNot Nothing Then sr.Close()
+            tmp_myStreamWriter.Close()
             MsgBox("Fehler: Datei " & vbCrLf & tmp_Dateiname & vbCrLf & " kann nicht geöffnet werden", vbOKOnly, PKtName)
         End Try
         frmMain.Button1.Text = "&Export"
@@ -413,8 +414,9 @@ Partial Module mdlExporter
         CancelRunning = False
         tmpstr_SourceSeperator = ";"
 
+        Dim sr As StreamReader = Nothing
         Try
-            Dim sr As StreamReader = New StreamReader(tmp_Dateiname, Encoding.Default)
+            sr = New StreamReader(tmp_Dateiname, Encoding.Default)
             Do
                 frmMain.Button1.Select()
                 tmpstr_Dataset = sr.ReadLine()
@@ -507,6 +509,8 @@ Partial Module mdlExporter
             MsgBox("Daten in " & vbCrLf & DateiOut & vbCrLf & " exportiert", vbOKOnly, PKtName)
         Catch tmp_Ex As Exception
             CSV_To_OpenScape = -1
+            If sr IsNot Nothing Then sr.Close()
+            tmp_myStreamWriter.Close()
             MsgBox("Fehler: Datei " & vbCrLf & tmp_Dateiname & vbCrLf & " kann nicht geöffnet werden", vbOKOnly, PKtName)
         End Try
         frmMain.Button1.Text = "&Export"
@@ -659,7 +663,7 @@ Partial Module mdlExporter
     ''' Regex.Replace throw ArgumentNullException.
     ''' </summary>
     Public Function Remove_Zeichen(MyValue As String) As String
-        Remove_Zeichen = Regex.Replace(MyValue, "[ABCDEDFGHIJKLMNOPQRSTUVWÄÜÖabcdefghijklmnopqrestuvwxyzäöüß\.,!?;:]", "")
+        Remove_Zeichen = Regex.Replace(MyValue, "[ABCDEDFGHIJKLMNOPQRSTUVWXYZÄÜÖabcdefghijklmnopqrestuvwxyzäöüß\.,!?;:]", "")
     End Function
 
 End Module

@@ -267,8 +267,8 @@ Partial Module mdlExporter
                                 Case Else
                                     'Deutsches Festnetz
                                     mýLandvorwahl = "+49"
-                                    MyVorwahl = Mid(Wert, 2, 4)
-                                    MyPhone = Right(Wert, Len(Wert) - 5)
+                                    MyVorwahl = Mid(Wert, 1, 4)
+                                    MyPhone = Right(Wert, Len(Wert) - 4)
                             End Select
 
                             MyBlock = OutputFormat
@@ -363,7 +363,7 @@ Partial Module mdlExporter
         ' "[]" is left behind when a bracketed placeholder had an empty value: "Nachname [Firma]"
         ' with no company gives "Doe".
         MyFormat = Replace(MyFormat, "[]", "")
-        MyFormat = Replace(MyFormat, ",,", "")
+        MyFormat = Replace(MyFormat, ",,", ",")
 
         MyFormat = Trim(MyFormat)
 
@@ -406,7 +406,8 @@ Partial Module mdlExporter
         End If
 
         MyPhone = MyData(Welcher)
-        MyPhone = OnlyNumbers(MyPhone)
+        ' A leading + becomes 00, as in the other conversions.
+        MyPhone = Replace(OnlyNumbers(MyPhone), "+", "00")
         If MyPhone <> "" Then
             ' Numbers of 3 characters or fewer give an empty string.
             If Len(MyPhone) > 3 Then

@@ -266,9 +266,9 @@ Partial Module mdlExporter
                     objWriter.WriteLine("BEGIN:VCARD")
                     objWriter.WriteLine("VERSION:3.0")
                     objWriter.WriteLine("N:" & Trim(objOutlookKontaktItem.LastName) & ";" & Trim(objOutlookKontaktItem.FirstName) & ";;" & Trim("") & ";")
-                    objWriter.WriteLine("FN:;" & Trim(Trim("") & " " & Trim(objOutlookKontaktItem.FirstName) & " " & Trim(objOutlookKontaktItem.LastName)))
+                    objWriter.WriteLine("FN:" & Trim(Trim("") & " " & Trim(objOutlookKontaktItem.FirstName) & " " & Trim(objOutlookKontaktItem.LastName)))
 
-                    If Trim(objOutlookKontaktItem.CompanyName) <> "" Then objWriter.WriteLine("Org;" & Trim(objOutlookKontaktItem.CompanyName))
+                    If Trim(objOutlookKontaktItem.CompanyName) <> "" Then objWriter.WriteLine("ORG:" & Trim(objOutlookKontaktItem.CompanyName))
 
                     tmpTel = Get_Telefonnumber(objOutlookKontaktItem.HomeTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, False)
                     If tmpTel <> "" Then objWriter.WriteLine("TEL;type=HOME;type=pref:" & tmpTel)

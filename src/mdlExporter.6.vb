@@ -287,10 +287,7 @@ ExitFunc:
                     strTNumber = Get_Telefonnumber(oItem.Business2TelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, False)
                     If strTNumber <> "" Then
                         With .Add(Row)
-                            ' The list shows the fixed text " (BT2)" here while the file line uses
-                            ' CustomerSubString("BT2"). List and file agree only if
-                            ' mdlMain.Extension3 holds that text.
-                            .SubItems.Add(sName & " (BT2)")
+                            .SubItems.Add(sName & CustomerSubString("BT2"))
                             .SubItems.Add(strTNumber)
                         End With
 

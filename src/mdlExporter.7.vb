@@ -73,6 +73,8 @@ Partial Module mdlExporter
                     LViewItem.SubItems.Add(strTelefon(0))
                     LViewItem.SubItems.Add(strTelefon(1))
                     LViewItem.SubItems.Add(strTelefon(2))
+                    ' A quote inside the name is doubled, so the quoted field stays whole.
+                    strName = Replace(strName, """", """""")
                     If strTelefon(0) <> "" Then
                     ' Each number gets its own line, with the name suffixed H for home, W for
                     ' business and M for mobile, e.g. "Anna Berg H","0301234".
@@ -151,9 +153,8 @@ Partial Module mdlExporter
         Dim oSheet As Microsoft.Office.Interop.Excel.Worksheet
         xlWorkBook = xlApp.Workbooks.Add()
 
-        ' The sheet is looked up by name, so the new workbook must contain a sheet called Tabelle1
-        ' or this lookup fails.
-        oSheet = xlWorkBook.Worksheets("Tabelle1")
+        ' The first sheet of the new workbook, whatever its name in the installed language.
+        oSheet = xlWorkBook.Worksheets(1)
 
         ' Row 1 holds the headers. Each column number here must match the column number used for
         ' the data writes below.
@@ -343,11 +344,9 @@ Partial Module mdlExporter
                 oSheet.Cells(i, 56) = oEintrag.Email3DisplayName
                 oSheet.Cells(i, 57) = oEintrag.ReferredBy
                 Try
-                    ' Outlook stores an unset date as 1 January 4501. The test compares the
-                    ' culture-formatted string, so it only recognises that value when the current
-                    ' culture prints it as 01.01.4501 00:00:00. Any error reading or converting
-                    ' the date leaves the cell empty.
-                    If oEintrag.Birthday.ToString = "01.01.4501 00:00:00" Then
+                    ' Outlook stores an unset date as 1 January 4501. Any error reading or
+                    ' converting the date leaves the cell empty.
+                    If oEintrag.Birthday = #1/1/4501# Then
                         oSheet.Cells(i, 58) = ""
                     Else
                         ' The date is written as culture-formatted text rather than as a date
@@ -362,8 +361,8 @@ Partial Module mdlExporter
                 oSheet.Cells(i, 61) = oEintrag.Initials
                 oSheet.Cells(i, 62) = oEintrag.InternetFreeBusyAddress
                 Try
-                    ' Same empty-date test as Birthday, with the same culture dependence.
-                    If oEintrag.Anniversary.ToString = "01.01.4501 00:00:00" Then
+                    ' Same empty-date test as Birthday.
+                    If oEintrag.Anniversary = #1/1/4501# Then
                         oSheet.Cells(i, 63) = ""
                     Else
                         oSheet.Cells(i, 63) = CStr(CDate(oEintrag.Anniversary.ToString))

@@ -66,31 +66,32 @@ Partial Module mdlExporter
                     Application.DoEvents()
 
                     With .ListView1.Items.Add(CStr(Zaehler))
+                        Name = Formatiere_OutlookKontakt(olContact, NamensFormat)
                         .SubItems.Add(Name)
                         ' Only the Title read is guarded. If it throws, the first column is left
                         ' empty and the row still gets all its fields.
                         Try
-                            CSVSting = olContact.Title
+                            CSVSting = Get_CSV_Value(olContact.Title)
                         Catch
                             CSVSting = ""
                         End Try
-                        CSVSting = CSVSting & ";" & olContact.FirstName
-                        CSVSting = CSVSting & ";" & olContact.MiddleName
-                        CSVSting = CSVSting & ";" & olContact.LastName
-                        CSVSting = CSVSting & ";" & olContact.Suffix
-                        CSVSting = CSVSting & ";" & olContact.CompanyName
-                        CSVSting = CSVSting & ";" & olContact.Department
-                        CSVSting = CSVSting & ";" & olContact.JobTitle
-                        CSVSting = CSVSting & ";" & olContact.BusinessAddressStreet
-                        CSVSting = CSVSting & ";" & olContact.BusinessAddressCity
-                        CSVSting = CSVSting & ";" & olContact.BusinessAddressState
-                        CSVSting = CSVSting & ";" & olContact.BusinessAddressPostalCode
-                        CSVSting = CSVSting & ";" & olContact.BusinessAddressCountry
-                        CSVSting = CSVSting & ";" & olContact.HomeAddressStreet
-                        CSVSting = CSVSting & ";" & olContact.HomeAddressCity
-                        CSVSting = CSVSting & ";" & olContact.HomeAddressState
-                        CSVSting = CSVSting & ";" & olContact.HomeAddressPostalCode
-                        CSVSting = CSVSting & ";" & olContact.HomeAddressCountry
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.FirstName)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.MiddleName)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.LastName)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.Suffix)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.CompanyName)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.Department)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.JobTitle)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.BusinessAddressStreet)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.BusinessAddressCity)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.BusinessAddressState)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.BusinessAddressPostalCode)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.BusinessAddressCountry)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.HomeAddressStreet)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.HomeAddressCity)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.HomeAddressState)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.HomeAddressPostalCode)
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.HomeAddressCountry)
                         ' Only eight of these numbers also go into the list view: business,
                         ' business 2, company main, home, home 2, mobile, other and primary.
                         ' Assistant, car, pager and the fax numbers go to the file only.
@@ -130,17 +131,14 @@ Partial Module mdlExporter
                         Telefonnummer = Get_Telefonnumber(olContact.PrimaryTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
                         CSVSting = CSVSting & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
-                        CSVSting = CSVSting & ";" & olContact.Profession
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.Profession)
                         CSVSting = CSVSting & ";" & ValidateEmail(olContact.Email1Address)
                         CSVSting = CSVSting & ";" & ValidateEmail(olContact.Email2Address)
                         CSVSting = CSVSting & ";" & ValidateEmail(olContact.Email3Address)
                         Try
-                            ' Outlook stores "no birthday" as 1 January 4501. This string test
-                            ' only matches when the current culture formats dates as dd.MM.yyyy
-                            ' HH:mm:ss; under another culture that date goes to the Else branch. A
-                            ' failing read also writes an empty column, so the row keeps all 39
-                            ' fields.
-                            If olContact.Birthday.ToString = "01.01.4501 00:00:00" Then
+                            ' Outlook stores "no birthday" as 1 January 4501. A failing read also
+                            ' writes an empty column, so the row keeps all 39 fields.
+                            If olContact.Birthday = #1/1/4501# Then
                                 CSVSting = CSVSting & ";"
                             Else
                                 CSVSting = CSVSting & ";" & CDate(olContact.Birthday.ToString)
@@ -151,7 +149,7 @@ Partial Module mdlExporter
                         End Try
                         ' Gender is an enum, so CStr writes its numeric value, not its name.
                         CSVSting = CSVSting & ";" & CStr(olContact.Gender)
-                        CSVSting = CSVSting & ";" & olContact.WebPage
+                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.WebPage)
                         ' The row is written before the trial and cancel checks, so a trial run
                         ' writes exactly 20 rows and a cancel still completes the current row.
                         Ausgabedatei.WriteLine(CSVSting)
@@ -177,6 +175,17 @@ meinederror:
 
         Ausgabedatei.Close()
         Outlook_To_Outlook_CSV = Zaehler
+    End Function
+
+    ''' <summary>
+    ''' A text field of the semicolon-separated file: a value holding a semicolon, a quote or a
+    ''' line break is put in quotes, with its quotes doubled. Other values stay as they are.
+    ''' </summary>
+    Private Function Get_CSV_Value(ByVal MyValue As String) As String
+        If InStr(MyValue, ";") > 0 OrElse InStr(MyValue, """") > 0 OrElse InStr(MyValue, vbCr) > 0 OrElse InStr(MyValue, vbLf) > 0 Then
+            Return """" & Replace(MyValue, """", """""") & """"
+        End If
+        Return MyValue
     End Function
     '----------------------------------------------------------------------------------------------------------
     'Phone++ Simple
@@ -575,9 +584,8 @@ meinederror:
         OutputFormat = "IVN"
         Application.DoEvents()
         '------------------------------------------------------
-        Dim objXMLdocument As New XmlTextWriter(DateiOut, Encoding.Default)
-        ' The writer uses Encoding.Default, the system ANSI code page, and this declaration names
-        ' no encoding.
+        Dim objXMLdocument As New XmlTextWriter(DateiOut, Encoding.UTF8)
+        ' The writer uses UTF-8, the encoding that this declaration, naming none, implies.
         objXMLdocument.WriteProcessingInstruction("xml", "version=""1.0""") ' Start document information
         objXMLdocument.Formatting = Formatting.Indented                        ' Print each element within a new line
         objXMLdocument.Indentation = 4

@@ -412,7 +412,7 @@ Public Module SendMail
             Dim smtpClient As New System.Net.Mail.SmtpClient("smtp.vendor.example")
 
             smtpClient.UseDefaultCredentials = False
-            smtpClient.EnableSsl = False
+            smtpClient.EnableSsl = True
             smtpClient.Port = 587
             smtpClient.Credentials = New System.Net.NetworkCredential("YOUR_SMTP_USER", "YOUR_SMTP_PASSWORD")
 
@@ -420,7 +420,6 @@ Public Module SendMail
             ' Senden...
             Try
                 smtpClient.Send(newMail)
-                smtpClient.Dispose()
                 Send_Email = True
             Catch ex As Exception
 
@@ -434,6 +433,8 @@ Public Module SendMail
 
                 MsgBox(sEx)
 
+            Finally
+                smtpClient.Dispose()
             End Try
 
         Catch ex As Exception
@@ -495,9 +496,8 @@ Module mdlExchange
 
         'Ergebnis prüfen ( bei zwei verschachtelten Ordnern mit gleichen Namen Fehler )
         If fld Is Nothing Or fld.Name <> folders(UBound(folders)) Then
-            ' End stops the whole application, not just this function.
             MsgBox("Ordner nicht gefunden!", , "Achtung")
-            End
+            Return Nothing
         End If
 
         GetPublicFolder = fld
@@ -514,10 +514,11 @@ Module mdlImage
     Public Function WriteBase64(oWriter As StreamWriter, sFileIn As String) As Boolean
 
         WriteBase64 = False
+        Dim FSin As FileStream = Nothing
 
         Try
 
-            Dim FSin As New FileStream(sFileIn, FileMode.Open, FileAccess.Read)
+            FSin = New FileStream(sFileIn, FileMode.Open, FileAccess.Read)
             Dim pos As Integer
 
             oWriter.WriteLine("PHOTO;TYPE=JPEG;ENCODING=BASE64:")
@@ -546,6 +547,7 @@ Module mdlImage
 
         Catch ex As Exception
             ' On failure the PHOTO header may already be in oWriter.
+            If FSin IsNot Nothing Then FSin.Close()
             Return False
         End Try
 
@@ -591,7 +593,9 @@ Module mdlImage
         If File_Exist(BildPath) Then
 
             ' The image is always re-encoded as PNG, whatever the source format is.
-            ImportImage = ImageToBase64(CType(System.Drawing.Image.FromFile(BildPath), System.Drawing.Bitmap), System.Drawing.Imaging.ImageFormat.Png)
+            Using Bild As System.Drawing.Image = System.Drawing.Image.FromFile(BildPath)
+                ImportImage = ImageToBase64(CType(Bild, System.Drawing.Bitmap), System.Drawing.Imaging.ImageFormat.Png)
+            End Using
 
             Return ImportImage
 

@@ -175,6 +175,8 @@ Partial Module mdlExporter
             MsgBox("Daten in " & vbCrLf & DateiOut & vbCrLf & " exportiert", vbOKOnly, PKtName)
         Catch
             Tormedor_To_MyPortalSmart = -1
+            If fs IsNot Nothing Then fs.Close()
+            MyFile.Close()
             MsgBox("Fehler: Datei " & vbCrLf & Datei & vbCrLf & " kann nicht geöffnet werden", vbOKOnly, PKtName)
         End Try
     End Function
@@ -255,9 +257,9 @@ Partial Module mdlExporter
                         ' gets "* myContacts", and the Phone 1-3 type/value pairs are
                         ' Mobile/Phone2, Work/Phone1 and Home/Phone3. Values are written unquoted.
                         OutLine = name & _
-                        "," & last & _
+                        "," & first & _
                         ",," & _
-                        first & _
+                        last & _
                         ",,,,,,,,,,,,,,,,,,,,,,,,,* myContacts,* ," & Notizen & _
                         ",Mobile" & _
                         "," & Phone2 & _
@@ -286,6 +288,8 @@ Partial Module mdlExporter
             MsgBox("Daten in " & vbCrLf & DateiOut & vbCrLf & " exportiert", vbOKOnly, PKtName)
         Catch
             CSV_To_GoogleContacts = -1
+            If fs IsNot Nothing Then fs.Close()
+            MyFile.Close()
             MsgBox("Fehler: Datei " & vbCrLf & Datei & vbCrLf & " kann nicht geöffnet werden", vbOKOnly, PKtName)
         End Try
     End Function

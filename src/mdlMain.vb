@@ -410,7 +410,7 @@ Module mdlMain
 
         'Nachricht
         If sBody.Length > 0 Then
-            AddMailParam(sAllParam, "body=" & sBody.Replace(vbLf, "%0d").Replace(vbCr, "%0a"))
+            AddMailParam(sAllParam, "body=" & sBody.Replace(vbCr, "%0d").Replace(vbLf, "%0a"))
         End If
 
         'versenden
@@ -435,7 +435,7 @@ Module mdlMain
 
         For i = 0 To 255 Step +1
             Select Case i
-                Case 0 To 37, 39 To 43, 58 To 63, 91 To 94, 96, 123 To 222
+                Case 0 To 37, 39 To 44, 47, 58 To 64, 91 To 94, 96, 123 To 222
                     ' Each byte marked True may be part of an address; any byte marked False ends
                     ' the scan to the left or right of an '@'.
                     EMailChar(i) = False
@@ -456,15 +456,13 @@ Module mdlMain
                 While (i >= 0) AndAlso EMailChar(CInt(b(i)))
                     i -= 1
                 End While
-                If i >= 0 Then
-                    j = idx + 1
-                    While (j < b.Length) AndAlso EMailChar(CInt(b(j)))
-                        j += 1
-                    End While
-                    ' The slice runs from the first address byte after the left stop to the byte
-                    ' before the right stop.
-                    EMails.Add(System.Text.Encoding.ASCII.GetString(b, i + 1, j - i - 1))
-                End If
+                j = idx + 1
+                While (j < b.Length) AndAlso EMailChar(CInt(b(j)))
+                    j += 1
+                End While
+                ' The slice runs from the first address byte after the left stop (or the text's
+                ' start) to the byte before the right stop.
+                EMails.Add(System.Text.Encoding.ASCII.GetString(b, i + 1, j - i - 1))
             End If
         Loop While idx >= 0
         Return EMails
@@ -493,10 +491,8 @@ Module mdlMain
                 Dim ratio As Double
                 ratio = 100 - (Width / MyImage.Width)
                 ratio = ratio / 100
-                Dim NewWidth As Integer = MyImage.Width - (MyImage.Width * ratio)
-                Dim NewHeight As Integer = MyImage.Height - (MyImage.Height * ratio)
-                NewWidth = (NewWidth * 100)
-                NewHeight = (NewHeight * 100) ' Keep the ratio.
+                Dim NewWidth As Integer = (MyImage.Width - (MyImage.Width * ratio)) * 100
+                Dim NewHeight As Integer = (MyImage.Height - (MyImage.Height * ratio)) * 100 ' Keep the ratio.
 
                 Dim ResizedBitmap As New Bitmap(NewWidth, NewHeight)
                 Dim g As Graphics = Graphics.FromImage(ResizedBitmap)
@@ -505,15 +501,18 @@ Module mdlMain
                 g.Dispose()
                 MyImage.Dispose()
                 ResizedBitmap.Save(TargetImage, Imaging.ImageFormat.Jpeg)
+                ResizedBitmap.Dispose()
             Catch ex As Exception
-
+                ' A failed resize keeps the source and returns False.
+                MyImage.Dispose()
+                Return False
             End Try
         Else
 
             ' A Bitmap built from a path keeps the file locked until it is disposed, so it is
             ' released before the copy and a possible delete.
             MyImage.Dispose()
-            MyFile_Copy(SrcImage, TargetImage)
+            If Not MyFile_Copy(SrcImage, TargetImage) Then Return False
 
         End If
 
@@ -522,7 +521,6 @@ Module mdlMain
             File_Delete(SrcImage)
         End If
 
-        ' Always True; failures in resizing or copying are not reported through the return value.
         Return True
     End Function
 
@@ -532,18 +530,19 @@ Module mdlMain
             ' An array declared with upper bound 30720 holds 30721 bytes; each read fills at most
             ' 30720 of them.
             Dim btBuffer(iBufferSize) As Byte
-            Dim fsRead As New FileStream(Source, FileMode.Open, FileAccess.Read, FileShare.Read)
-            ' FileMode.Create replaces any existing target file.
-            Dim fsWrite As New FileStream(Target, FileMode.Create, FileAccess.Write)
-            While fsRead.Position < fsRead.Length
-                Dim iBytesRead As Integer = fsRead.Read(btBuffer, 0, iBufferSize)
-                fsWrite.Write(btBuffer, 0, iBytesRead)
-            End While
-            fsRead.Close()
-            fsWrite.Close()
+            Using fsRead As New FileStream(Source, FileMode.Open, FileAccess.Read, FileShare.Read)
+                ' FileMode.Create replaces any existing target file.
+                Using fsWrite As New FileStream(Target, FileMode.Create, FileAccess.Write)
+                    While fsRead.Position < fsRead.Length
+                        Dim iBytesRead As Integer = fsRead.Read(btBuffer, 0, iBufferSize)
+                        fsWrite.Write(btBuffer, 0, iBytesRead)
+                    End While
+                End Using
+            End Using
         Catch tmpErr As Exception
-            ' Errors show a message box but the function still returns True.
+            ' Errors show a message box and return False.
             MsgBox(tmpErr.Message, MsgBoxStyle.Critical, "Error")
+            Return False
         End Try
         Return True
     End Function

@@ -41,6 +41,26 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub VCard_Datei_mit_Namen_und_Firma()
+        Start()
+        Kontakt("Anna", "Berg", Firma:="Berg & Co")
+        Exportiere(6)
+        Dim Zeilen() As String = File.ReadAllLines(Path.Combine(Exportordner, "vcard.vcf"))
+        Assert.Contains("FN:Anna Berg", Zeilen)
+        Assert.Contains("ORG:Berg & Co", Zeilen)
+    End Sub
+
+    <Fact>
+    Public Sub Outlook_CSV_setzt_Felder_mit_Trennern_in_Anfuehrungszeichen()
+        Start()
+        Dim Anna = Kontakt("Anna", "Berg", Firma:="Berg; Co")
+        Anna.BusinessAddressStreet = "Hauptstr. 1" & vbLf & "Hinterhaus"
+        Anna.Save()
+        Exportiere(8)
+        Assert.Contains(";Anna;;Berg;;""Berg; Co"";;;""Hauptstr. 1" & vbLf & "Hinterhaus"";", File.ReadAllText(Path.Combine(Exportordner, "outlook.csv")))
+    End Sub
+
+    <Fact>
     Public Sub Testversion_endet_nach_20_Kontakten()
         Start()
         For i As Integer = 1 To 25
@@ -134,6 +154,7 @@ Public Class ExportTests
         Assert.Equal("+49 (711) 1234567", mdlExporter.CreateTelefonNumber("+4907111234567", False, "I (V) N"))
         Assert.Equal("", mdlExporter.CreateTelefonNumber("1234", False, "I (V) N"))
         Assert.Equal("1234", mdlExporter.CreateTelefonNumber("1234", False, "I (V) N", True))
+        Assert.Equal("+49 (7111) 234567", mdlExporter.CreateTelefonNumber("7111234567", False, "I (V) N"))
     End Sub
 
     <Fact>
@@ -151,9 +172,11 @@ Public Class ExportTests
         Assert.Equal("Berg", mdlExporter.Create_KundenName("Nachname [Firma]", "", "Anna", "Berg"))
         Assert.Equal("Berg [Co]", mdlExporter.Create_KundenName("Nachname [Firma]", "Co", "Anna", "Berg"))
         Assert.Equal("Berg", mdlExporter.Create_KundenName("Firma, Nachname", "", "Anna", "Berg"))
+        Assert.Equal("Berg,Co", mdlExporter.Create_KundenName("Nachname,Vorname,Firma", "Co", "", "Berg"))
         Assert.Equal("anna@berg.example", mdlMain.ValidateEmail("anna@berg.example"))
         Assert.Equal("", mdlMain.ValidateEmail("anna@berg"))
         Assert.Equal("", mdlMain.ValidateEmail(Nothing))
+        Assert.Equal({"anna@berg.example", "bernd@adler.example"}, mdlMain.FilterEMail("anna@berg.example,bernd@adler.example"))
     End Sub
 
 End Class

@@ -24,7 +24,7 @@ Public Class KonvertierungTests
     Public Sub CSV_zu_MyPortal()
         Dim f As FrmMain = Start()
         Dim Text As String = Konvertiere(f.CVSToMyPortalToolStripMenuItem, Datei("liste.csv", Kopf, Anna), "cst_to_myportal.csv")
-        Assert.Equal("Index; First name; Last name; Phone no. business ; Phone no. mobile; Phone no. home; E-mail address" & vbCrLf & "1;;Anna Berg;0301234567;+4989555666;01719876543;anna@berg.example" & vbCrLf, Text.Replace(vbLf, vbCrLf).Replace(vbCr & vbCrLf, vbCrLf))
+        Assert.Equal("Index; First name; Last name; Phone no. business ; Phone no. mobile; Phone no. home; E-mail address" & vbCrLf & "1;;Anna Berg;0301234567;01719876543;+4989555666;anna@berg.example" & vbCrLf, Text.Replace(vbLf, vbCrLf).Replace(vbCr & vbCrLf, vbCrLf))
         Assert.Equal("Anna Berg", f.ListView1.Items(0).SubItems(2).Text)
     End Sub
 
@@ -51,7 +51,7 @@ Public Class KonvertierungTests
     Public Sub CSV_zu_Google_Contacts()
         Dim f As FrmMain = Start()
         Dim Text As String = Konvertiere(f.KonvertiereCSVToGoogleContactsToolStripMenuItem, Datei("liste.csv", "Nachname;Vorname;Arbeit;Mobil", "Berg;Anna;030 1234567;0171 9876543"), "csv_to_google_contacts.csv")
-        Assert.Contains("Berg Anna,Berg,,Anna,,,,,,,,,,,,,,,,,,,,,,,,,* myContacts,* ,,Mobile,01719876543,Work,0301234567,Home,", Text)
+        Assert.Contains("Berg Anna,Anna,,Berg,,,,,,,,,,,,,,,,,,,,,,,,,* myContacts,* ,,Mobile,01719876543,Work,0301234567,Home,", Text)
     End Sub
 
     <Fact>
@@ -67,8 +67,8 @@ Public Class KonvertierungTests
     <Fact>
     Public Sub Auerswald_zu_Siemens_CSV()
         Dim f As FrmMain = Start()
-        Dim Text As String = Konvertiere(f.CSVDateiKorrigierenFürSiemensToolStripMenuItem, Datei("auerswald.csv", AuerswaldKopf, AuerswaldAnna, "2;;;Firma Zentrale;;Sonstige;0800 123"), "auerswald_siemens.csv")
-        Assert.Equal({"00301234567;Anna Berg G", "001719876543;Anna Berg M", "00800123;Firma Zentrale"}, Text.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+        Dim Text As String = Konvertiere(f.CSVDateiKorrigierenFürSiemensToolStripMenuItem, Datei("auerswald.csv", AuerswaldKopf, AuerswaldAnna, "2;;;Firma Zentrale;;Sonstige;0800 123;Privat;+49 89 555666"), "auerswald_siemens.csv")
+        Assert.Equal({"00301234567;Anna Berg G", "001719876543;Anna Berg M", "00800123;Firma Zentrale", "0004989555666;Firma Zentrale P"}, Text.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries))
         Assert.Equal("&Export", f.Button1.Text)
     End Sub
 
@@ -81,6 +81,17 @@ Public Class KonvertierungTests
         Assert.Contains(">Anna Berg M<", Text)
         Assert.EndsWith("</Workbook>", Text.Trim())
         Assert.False(mdlMain.Running)
+    End Sub
+
+    <Fact>
+    Public Sub CSV_zu_Leib()
+        Start()
+        Dim Quelle As String = Datei("liste.csv", "Vorname;Nachname;Arbeit;Zentrale;Mobil;EMail", "Anna;Berg;030 1;030 2;+49 171 3;anna@berg.example")
+        Dateien.Enqueue(Quelle)
+        Beantwortet(Sub() mdlExporter.CSV_To_Leib("leib.csv"))
+        Dim Zeilen() As String = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(Quelle), "leib.csv"))
+        Assert.Equal(2, Zeilen.Length)
+        Assert.Equal("""1"",""0301"",""0302"","""",""00491713"","""",""Anna"",""Berg"","""",""0"",""0"","""","""",""anna@berg.example"","""",""""", Zeilen(1))
     End Sub
 
     <Fact>

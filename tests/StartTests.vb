@@ -50,6 +50,23 @@ Public Class StartTests
         Assert.Equal({"[A]", "X=4", "y=3", "[B]", "x= zwei "}, File.ReadAllLines(Ini.Pfad))
     End Sub
 
+    ''' <summary>A database field as Fill writes it: its type code, value and size.</summary>
+    Public Class Feld
+        Public Property Type As Integer
+        Public Property Value As Object
+        Public Property DefinedSize As Integer = 50
+    End Class
+
+    <Fact>
+    Public Sub Fill_schreibt_Datum_und_Null()
+        Dim Datum As New Feld With {.Type = 7}
+        Assert.Equal("03.04.1980", mdlDatabase.Fill(Datum, #4/3/1980#))
+        Assert.Equal("03.04.1980", Datum.Value)
+        Dim Leer As New Feld With {.Type = 7}
+        mdlDatabase.Fill(Leer, "kein Datum")
+        Assert.Equal(DBNull.Value, Leer.Value)
+    End Sub
+
     <Fact>
     Public Sub Dateipfade_mit_beiden_Trennern()
         Assert.Equal("/home/anna/", mdlMain.ExtractFilePath("/home/anna/liste.csv"))

@@ -90,4 +90,26 @@ Public Class VCardTests
         Assert.Equal("&Export", f.Button1.Text)
     End Sub
 
+    <Fact>
+    Public Sub ResizeImage_verkleinert_und_behaelt_die_Quelle_bei_Fehlern()
+        Dim Ordner As String = NeuerOrdner()
+        Dim Quelle As String = Path.Combine(Ordner, "breit.png")
+        Using b As New Drawing.Bitmap(2048, 1024)
+            b.Save(Quelle, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Assert.True(mdlMain.ResizeImage(Quelle, Path.Combine(Ordner, "klein.jpg"), 1024))
+        Using k As New Drawing.Bitmap(Path.Combine(Ordner, "klein.jpg"))
+            Assert.Equal(New Drawing.Size(1024, 512), k.Size)
+        End Using
+
+        ' A target that cannot be written keeps the source, resized or copied.
+        Dim Fehlt As String = Path.Combine(Ordner, "fehlt", "bild.jpg")
+        Assert.False(mdlMain.ResizeImage(Quelle, Fehlt, 1024, True))
+        Assert.True(File.Exists(Quelle))
+        Dim Kopiert As Boolean = True
+        Beantwortet(Sub() Kopiert = mdlMain.ResizeImage(Quelle, Fehlt, 4096, True))
+        Assert.False(Kopiert)
+        Assert.True(File.Exists(Quelle))
+    End Sub
+
 End Class
