@@ -447,6 +447,8 @@ ExitFunc:
 					'"Groß Britannien",1,"11111111111111111111111111111",222222222222,33333333333333333
 					'PRI,BUS,1,0123456789ABCDEF,123456789ABCDEF,123456789ABCDEF,123456789ABCDEF
 
+					' A quote inside the name is doubled, so the quoted field stays whole.
+					sName = Replace(sName, """", """""")
 					ts = """" & sName & """,1,"
 					' The prefix ends with a comma, so the first non-empty number is appended
 					' without one and every later number gets its own comma. Empty numbers leave
@@ -589,6 +591,9 @@ ExitFunc:
                         'Keine Telefonnummer getroffen, deshalb Absatz ueberspringen.
                         GoTo CsvSkip1
                     End If
+
+                    ' A quote inside the name is doubled, so the quoted fields stay whole.
+                    sName = Replace(sName, """", """""")
 
                     ' A contact with one number gets a single plain row. Two or three numbers get
                     ' a MASTER row carrying sMasterID in the number field, then one member row per

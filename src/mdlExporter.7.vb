@@ -116,15 +116,15 @@ Partial Module mdlExporter
     End Function
 
     ''' <summary>
-    ''' Wraps a non-empty value in double quotes, e.g. abc becomes "abc". An empty value or Nothing
-    ''' gives an empty string.
+    ''' Wraps a non-empty value in double quotes, doubling the quotes inside, e.g. abc becomes
+    ''' "abc". An empty value or Nothing gives an empty string.
     ''' </summary>
     Private Function Get_Kontakt_Value(MyValue As String) As String
         Dim strValue As String
 
         strValue = ""
         If Len(MyValue) > 0 Then ' vorhanden
-            strValue = """" & MyValue & """"
+            strValue = """" & Replace(MyValue, """", """""") & """"
         End If
         Get_Kontakt_Value = strValue
     End Function
