@@ -179,11 +179,12 @@ meinederror:
 
     ''' <summary>
     ''' A text field of the semicolon-separated file: a value holding a semicolon, a quote or a
-    ''' line break is put in quotes, with its quotes doubled. Other values stay as they are.
+    ''' line break is put in quotes by Get_Kontakt_Value, with its quotes doubled. Other values stay
+    ''' as they are.
     ''' </summary>
     Private Function Get_CSV_Value(ByVal MyValue As String) As String
         If InStr(MyValue, ";") > 0 OrElse InStr(MyValue, """") > 0 OrElse InStr(MyValue, vbCr) > 0 OrElse InStr(MyValue, vbLf) > 0 Then
-            Return """" & Replace(MyValue, """", """""") & """"
+            Return Get_Kontakt_Value(MyValue)
         End If
         Return MyValue
     End Function
