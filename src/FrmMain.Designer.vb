@@ -2,6 +2,22 @@
 Partial Class FrmMain
     Inherits System.Windows.Forms.Form
 
+    'Wird vom Windows Form-Designer benötigt.
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The Finally block makes sure the base form is disposed even if disposing the components
+        ' throws.
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
     'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
@@ -840,5 +856,84 @@ Partial Class FrmMain
 
     End Sub
 
-
+    Friend WithEvents RadioButton1 As RadioButton
+    Friend WithEvents RadioButton2 As RadioButton
+    Friend WithEvents RadioButton3 As RadioButton
+    Friend WithEvents RadioButton4 As RadioButton
+    Friend WithEvents TextBox1 As TextBox
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents TextBox2 As TextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Button1 As Button
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents lblSerial As Label
+    Friend WithEvents MenuStrip1 As MenuStrip
+    Friend WithEvents ProgrammToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SeriennummerAnfordernToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SeriennummerEingebenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents BeendenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RadioButton5 As RadioButton
+    Friend WithEvents ComboBox1 As ComboBox
+    Friend WithEvents Label14 As Label
+    Friend WithEvents CheckBox1 As CheckBox
+    Friend WithEvents Label15 As Label
+    Friend WithEvents ComboBox2 As ComboBox
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents ToolStripProgressBar1 As ToolStripProgressBar
+    Friend WithEvents ToolStripStatusLabel1 As ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As ToolStripStatusLabel
+    Friend WithEvents RadioButton6 As RadioButton
+    Friend WithEvents RadioButton7 As RadioButton
+    Friend WithEvents CheckBox2 As CheckBox
+    Friend WithEvents EinstellungenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExtrasToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CSVImportToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OpenFileDialog1 As OpenFileDialog
+    Friend WithEvents RadioButton8 As RadioButton
+    Friend WithEvents RadioButton9 As RadioButton
+    Friend WithEvents PictureBox1 As PictureBox
+    Friend WithEvents CSVDateiKorrigierenFürSiemensToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AuerswaldCSVZuSiemensXMLToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RadioButton10 As RadioButton
+    Friend WithEvents RadioButton11 As RadioButton
+    Friend WithEvents Label16 As Label
+    Friend WithEvents ComboBox3 As ComboBox
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents ExportBilderToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CheckBox3 As CheckBox
+    Friend WithEvents PictureBox2 As PictureBox
+    Friend WithEvents RadioButton12 As RadioButton
+    Friend WithEvents RadioButton13 As RadioButton
+    Friend WithEvents RadioButton14 As RadioButton
+    Friend WithEvents RadioButton15 As RadioButton
+    Friend WithEvents RadioButton16 As RadioButton
+    Friend WithEvents VCardToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExportiereVCardVersion2ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExportiereVCardVersion3ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExportiereVCardVersion4ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Label17 As Label
+    Friend WithEvents TextBox3 As TextBox
+    Friend WithEvents Label18 As Label
+    Friend WithEvents Button2 As Button
+    Friend WithEvents CVSToMyPortalToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CSVToSiemensXMLToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ListView1 As ListViewExtended
+    Friend WithEvents ABExportToMyPortalToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents KonvertiereCSVToGoogleContactsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CSVZuSiemensXMLToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents WelreZoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AnsichtToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents HellToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DunkelToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CheckBox4 As CheckBox
 End Class

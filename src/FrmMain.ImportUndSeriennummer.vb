@@ -4,22 +4,6 @@ Imports Microsoft.Office.Interop
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
-    'Wird vom Windows Form-Designer benötigt.
-    Private components As System.ComponentModel.IContainer
-
-    <System.Diagnostics.DebuggerNonUserCode()>
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' The Finally block makes sure the base form is disposed even if disposing the components
-        ' throws.
-        Try
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
-            End If
-        Finally
-            MyBase.Dispose(disposing)
-        End Try
-    End Sub
-
     ''' <summary>
     ''' Imports one contact per data row of an ASCII file. Returns the number of contacts created
     ''' plus one, or -1 on any exception. Example: three created contacts return 4.
