@@ -19,8 +19,6 @@ Public Module SendMail
 
         Dim Text As String = ""
 
-        Text = ""
-
         Text &= "Hallo, " & "Ich möchte das Programm " & PKtName & " erwerben und überweise den Betrag von " & ProgrammPreis & " an die PayPal-Adresse: payment@seller.example "
         Text &= vbNewLine & "Senden Sie bitte nachstenden Text per Email an payment@seller.example"
         Text &= vbNewLine
@@ -48,10 +46,10 @@ Public Module SendMail
                 System.Windows.Forms.Application.DoEvents()
 
                 Try
-                    Dim objOutook, objOutlookRecip, objOutlookMsg, objOutlookAttach
-                    objOutook = CreateObject("Outlook.Application")
+                    Dim objOutlook, objOutlookRecip, objOutlookMsg
+                    objOutlook = CreateObject("Outlook.Application")
                     ' 0 is olMailItem. The recipient type 1 below is olTo.
-                    objOutlookMsg = objOutook.CreateItem(0)
+                    objOutlookMsg = objOutlook.CreateItem(0)
                     objOutlookRecip = objOutlookMsg.Recipients.Add(Empfaenger)
                     objOutlookRecip.type = 1
                     objOutlookMsg.Subject = Betreff
@@ -109,10 +107,10 @@ Public Module SendMail
         Try
             ' Email Content...
             Dim senderAddress As New System.Net.Mail.MailAddress("info@vendor.example")
-            Dim recevierAddress As New System.Net.Mail.MailAddress(TO_Email_Address)
+            Dim receiverAddress As New System.Net.Mail.MailAddress(TO_Email_Address)
 
             ' Erzeuge Mailkit 
-            Dim newMail As New System.Net.Mail.MailMessage(senderAddress, recevierAddress)
+            Dim newMail As New System.Net.Mail.MailMessage(senderAddress, receiverAddress)
             If aTo.Length > 1 Then
                 Dim i As Integer
                 For i = 1 To (aTo.Length - 1)

@@ -1,6 +1,5 @@
 Imports System.IO
 Imports Microsoft.Office.Interop
-Imports Microsoft.Office.Core
 Imports System.Data.OleDb
 
 
@@ -8,7 +7,6 @@ Partial Module mdlExporter
 
     Public Function Export_Outlook_Bilder(ByVal SelectManuel As Boolean, ByVal Teilnehmer As String, ByVal OutputFormat As String, ByVal NamensFormat As String, Formatiere As Boolean, ByVal FileFormat As String, ByVal Sortierung As String) As Long
 
-        Dim MAPIFolder As Outlook.Folder
         Dim olMAPIFolder As Outlook.MAPIFolder
         Dim olNS As Outlook.NameSpace
         Dim olItems As Outlook.Items
@@ -18,8 +16,7 @@ Partial Module mdlExporter
         Dim sPath As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
 
         Dim lIndex As Long
-        Dim retValue As Long = 0
-        Dim sXML As String = ""
+        Dim sName As String = ""
         Dim lAnzahl As Integer = 0
 
         If Len(OutputFormat) = 0 Then
@@ -86,15 +83,12 @@ Partial Module mdlExporter
                 ' click set CancelRunning before the check below.
                 System.Windows.Forms.Application.DoEvents()
 
-                With FrmMain.ListView1.Items
-                End With
-
-                sXML = Formatiere_OutlookKontakt(olKontakt, NamensFormat)
+                sName = Formatiere_OutlookKontakt(olKontakt, NamensFormat)
 
                 ' A contact whose formatted name is empty is skipped, because it would produce no
                 ' usable file name.
-                If Not sXML = "" Then
-                    If ExportKontaktPicture(olKontakt, sPath, sXML) = True Then
+                If Not sName = "" Then
+                    If ExportKontaktPicture(olKontakt, sPath, sName) = True Then
                         lAnzahl = lAnzahl + 1
                     End If
                 End If
@@ -138,7 +132,6 @@ Partial Module mdlExporter
 
     Public Function ExportKontaktFirstPicture(ByVal olKontakt As Outlook.ContactItem, ByVal myPath As String, ByVal OutName As String) As Boolean
         Dim myDST As String, mySRC As String
-        Dim retValue As Boolean
         Dim CreateWarning As Boolean = False
 
         Dim overwrite As Boolean

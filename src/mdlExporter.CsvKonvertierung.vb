@@ -18,7 +18,7 @@ Partial Module mdlExporter
         Dim tmp_title As String
         Dim tmp_customer_id As Integer = 1
 
-        Dim tmp_Dateinummer As Integer
+        Dim tmp_Zeilennummer As Integer
 
         Dim tmp_firstname As String
         Dim tmp_lastname As String
@@ -71,7 +71,7 @@ Partial Module mdlExporter
         If tmp_Changed = False Then
             Exit Function
         End If
-        tmp_Dateinummer = 1
+        tmp_Zeilennummer = 1
         ' Encoding.UTF8 writes a byte order mark at the start of the new file.
         tmp_myCsvFileWriter = New StreamWriter(DateiOut, True, Encoding.UTF8)
 
@@ -140,7 +140,7 @@ Partial Module mdlExporter
                         End If
                         ' Shows the next id, which is the number of written entries plus one.
                         frmMain.ToolStripStatusLabel1.Text = tmp_customer_id
-                        tmp_Dateinummer = tmp_Dateinummer + 1
+                        tmp_Zeilennummer = tmp_Zeilennummer + 1
                     Catch tmp_ex As MalformedLineException
                         MsgBox("Line " & tmp_ex.Message & "is not valid and will be skipped.")
                     End Try
@@ -156,9 +156,9 @@ Partial Module mdlExporter
 
         tmp_myCsvFileWriter.Close()
 
-        ' tmp_Dateinummer starts at 1 and rises for every row read without a malformed-line error,
+        ' tmp_Zeilennummer starts at 1 and rises for every row read without a malformed-line error,
         ' including the header and rows without numbers. A header plus 10 rows returns 12.
-        CSV_To_Leib = tmp_Dateinummer
+        CSV_To_Leib = tmp_Zeilennummer
 
         MsgBox("Daten in " & vbCrLf & DateiOut & vbCrLf & " exportiert", vbOKOnly, PKtName)
 
@@ -173,8 +173,8 @@ Partial Module mdlExporter
         Dim Changed As Boolean = False
         Dim tmp_dateinummer As Integer = 1
         Dim tmp_Dateiname As String = ""
-        Dim tmpstr_Dateiname As String
-        Dim MyFiles As String()
+        Dim tmpstr_Ordner As String
+        Dim Felder As String()
         Dim tmpstr_myline As String
         Dim tmp_myStreamWriter As StreamWriter
 
@@ -200,15 +200,15 @@ Partial Module mdlExporter
         frmMain.ToolStripStatusLabel1.Text = 0
         System.Windows.Forms.Application.DoEvents()
 
-        tmpstr_Dateiname = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-        Changed = Create_Folder(AddBackslash(tmpstr_Dateiname, "\"c) & "OutlookExporter")
+        tmpstr_Ordner = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+        Changed = Create_Folder(AddBackslash(tmpstr_Ordner, "\"c) & "OutlookExporter")
         If Changed = True Then
-            tmpstr_Dateiname = AddBackslash(tmpstr_Dateiname, "\"c) & "OutlookExporter"
+            tmpstr_Ordner = AddBackslash(tmpstr_Ordner, "\"c) & "OutlookExporter"
         End If
         ' Replaces the Documents path, so output always goes next to the source file.
-        tmpstr_Dateiname = ExtractFilePath(tmp_Dateiname)
+        tmpstr_Ordner = ExtractFilePath(tmp_Dateiname)
 
-        DateiOut = AddBackslash(tmpstr_Dateiname, "\"c) & DateiOut
+        DateiOut = AddBackslash(tmpstr_Ordner, "\"c) & DateiOut
         ' Same delete-before-append rule as above; a failed delete returns 0.
         If File_Exist(DateiOut) = True Then
             Changed = File_Delete(DateiOut)
@@ -258,18 +258,18 @@ Partial Module mdlExporter
                 ' The separator is fixed to a semicolon, so only lines without one fall back to a
                 ' comma split.
                 If InStr(tmpstr_Dataset, tmpstr_SourceSeperator) > 0 And tmpstr_SourceSeperator <> "" Then
-                    MyFiles = Split(tmpstr_Dataset, tmpstr_SourceSeperator)
+                    Felder = Split(tmpstr_Dataset, tmpstr_SourceSeperator)
                 Else
                     If InStr(tmpstr_Dataset, ";") > 0 Then
-                        MyFiles = Split(tmpstr_Dataset, ";")
+                        Felder = Split(tmpstr_Dataset, ";")
                     Else
-                        MyFiles = Split(tmpstr_Dataset, ",")
+                        Felder = Split(tmpstr_Dataset, ",")
                     End If
                 End If
 
                 ' A line without any separator, such as an empty line, ends the whole read instead
                 ' of being skipped. Lines after it are never exported.
-                If UBound(MyFiles) <= 0 Then
+                If UBound(Felder) <= 0 Then
                     Exit Do
                 Else
                     ' The first line is skipped as the header regardless of its content.
@@ -278,29 +278,29 @@ Partial Module mdlExporter
                         ' A data line with fewer than 18 fields makes these indexes throw. The
                         ' catch below then ends the whole export with -1 instead of skipping the
                         ' line.
-                        tmpstr_Telefonnummer_geschäftlich = Trim(OnlyNumbers(MyFiles(8).ToString))
-                        tmpstr_Telefonnummer_privat = Trim(OnlyNumbers(MyFiles(13).ToString))
-                        tmpstr_Telefonnummer_mobil = Trim(OnlyNumbers(MyFiles(17).ToString))
+                        tmpstr_Telefonnummer_geschäftlich = Trim(OnlyNumbers(Felder(8).ToString))
+                        tmpstr_Telefonnummer_privat = Trim(OnlyNumbers(Felder(13).ToString))
+                        tmpstr_Telefonnummer_mobil = Trim(OnlyNumbers(Felder(17).ToString))
                         If tmpstr_Telefonnummer_geschäftlich <> "" Or tmpstr_Telefonnummer_privat <> "" Or tmpstr_Telefonnummer_mobil <> "" Then
                             tmpstr_myline = tmpstr_myline & tmp_dateinummer
                             tmpstr_myline = tmpstr_myline & ";"
                             ' The first-name column stays empty. First and last name go together
                             ' into the next column, cut to 16 characters.
-                            tmpstr_myline = tmpstr_myline & ";" & MyLeft(Trim(MyFiles(3).ToString & " " & MyFiles(4).ToString), 16)
+                            tmpstr_myline = tmpstr_myline & ";" & MyLeft(Trim(Felder(3).ToString & " " & Felder(4).ToString), 16)
                             tmpstr_myline = tmpstr_myline & ";" & tmpstr_Telefonnummer_geschäftlich
                             tmpstr_myline = tmpstr_myline & ";" & tmpstr_Telefonnummer_mobil
                             tmpstr_myline = tmpstr_myline & ";" & tmpstr_Telefonnummer_privat
-                            tmpstr_myline = tmpstr_myline & ";" & Trim(MyFiles(6).ToString)
+                            tmpstr_myline = tmpstr_myline & ";" & Trim(Felder(6).ToString)
 
                             tmp_myStreamWriter.WriteLine(tmpstr_myline)
 
                             tmp_item = frmMain.ListView1.Items.Add(tmp_Linecounter)
                             tmp_item.SubItems.Add(tmp_dateinummer)
-                            tmp_item.SubItems.Add(MyLeft(Trim(MyFiles(3).ToString & " " & MyFiles(4).ToString), 16))
+                            tmp_item.SubItems.Add(MyLeft(Trim(Felder(3).ToString & " " & Felder(4).ToString), 16))
                             tmp_item.SubItems.Add(tmpstr_Telefonnummer_geschäftlich)
                             tmp_item.SubItems.Add(tmpstr_Telefonnummer_privat)
                             tmp_item.SubItems.Add(tmpstr_Telefonnummer_mobil)
-                            tmp_item.SubItems.Add(Trim(MyFiles(6).ToString))
+                            tmp_item.SubItems.Add(Trim(Felder(6).ToString))
 
                             tmp_dateinummer = tmp_dateinummer + 1
                             frmMain.ToolStripStatusLabel1.Text = tmp_Linecounter
@@ -348,8 +348,8 @@ Partial Module mdlExporter
         Dim tmp_Name As String = ""
         Dim tmp_Telefonname As String = ""
         Dim tmp_Count As Integer = 0
-        Dim tmpstr_Dateiname As String
-        Dim MyFiles As String()
+        Dim tmpstr_Ordner As String
+        Dim Felder As String()
 
         CSV_To_OpenScape = 0
         If Running = True Then Exit Function
@@ -374,14 +374,14 @@ Partial Module mdlExporter
         frmMain.ToolStripStatusLabel1.Text = 0
         System.Windows.Forms.Application.DoEvents()
 
-        tmpstr_Dateiname = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-        Changed = Create_Folder(AddBackslash(tmpstr_Dateiname, "\"c) & "OutlookExporter")
+        tmpstr_Ordner = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+        Changed = Create_Folder(AddBackslash(tmpstr_Ordner, "\"c) & "OutlookExporter")
         If Changed = True Then
-            tmpstr_Dateiname = AddBackslash(tmpstr_Dateiname, "\"c) & "OutlookExporter"
+            tmpstr_Ordner = AddBackslash(tmpstr_Ordner, "\"c) & "OutlookExporter"
         End If
-        tmpstr_Dateiname = ExtractFilePath(tmp_Dateiname)
+        tmpstr_Ordner = ExtractFilePath(tmp_Dateiname)
 
-        DateiOut = AddBackslash(tmpstr_Dateiname, "\"c) & DateiOut
+        DateiOut = AddBackslash(tmpstr_Ordner, "\"c) & DateiOut
         ' Same delete-before-append rule; a failed delete returns 0.
         If File_Exist(DateiOut) = True Then
             Changed = File_Delete(DateiOut)
@@ -425,30 +425,30 @@ Partial Module mdlExporter
                 End If
                 tmpstr_Dataset = Replace(tmpstr_Dataset, Chr(34), "")
                 If InStr(tmpstr_Dataset, tmpstr_SourceSeperator) > 0 And tmpstr_SourceSeperator <> "" Then
-                    MyFiles = Split(tmpstr_Dataset, tmpstr_SourceSeperator)
+                    Felder = Split(tmpstr_Dataset, tmpstr_SourceSeperator)
                 Else
                     If InStr(tmpstr_Dataset, ";") > 0 Then
-                        MyFiles = Split(tmpstr_Dataset, ";")
+                        Felder = Split(tmpstr_Dataset, ";")
                     Else
-                        MyFiles = Split(tmpstr_Dataset, ",")
+                        Felder = Split(tmpstr_Dataset, ",")
                     End If
                 End If
 
-                If UBound(MyFiles) <= 0 Then
+                If UBound(Felder) <= 0 Then
                     Exit Do
                 Else
                     If tmp_Datasetcounter > 0 Then ' Erste Zeile enthält den Header
                         ' Same column indexes as the MyPortal export. A line with fewer than 18
                         ' fields ends the export with -1.
-                        tmpstr_Telefonnummer_geschäftlich = Trim(OnlyNumbers(MyFiles(8).ToString))
-                        tmpstr_Telefonnummer_privat = Trim(OnlyNumbers(MyFiles(13).ToString))
-                        tmpstr_Telefonnummer_mobil = Trim(OnlyNumbers(MyFiles(17).ToString))
+                        tmpstr_Telefonnummer_geschäftlich = Trim(OnlyNumbers(Felder(8).ToString))
+                        tmpstr_Telefonnummer_privat = Trim(OnlyNumbers(Felder(13).ToString))
+                        tmpstr_Telefonnummer_mobil = Trim(OnlyNumbers(Felder(17).ToString))
 
                         tmpstr_Telefonnummer_geschäftlich = Replace(tmpstr_Telefonnummer_geschäftlich, "+", "00")
                         tmpstr_Telefonnummer_privat = Replace(tmpstr_Telefonnummer_privat, "+", "00")
                         tmpstr_Telefonnummer_mobil = Replace(tmpstr_Telefonnummer_mobil, "+", "00")
 
-                        tmp_Name = Trim(MyFiles(3).ToString & " " & MyFiles(4).ToString)
+                        tmp_Name = Trim(Felder(3).ToString & " " & Felder(4).ToString)
                         If tmpstr_Telefonnummer_geschäftlich <> "" Then
                             tmp_Count = Len(Extension2)
                             ' The name is cut so that name plus suffix fits in 16 characters; for
@@ -523,9 +523,8 @@ Partial Module mdlExporter
     ''' not, the result is "030". With no match at all, the result is empty.
     ''' </summary>
     Private Function FoundVorwahl(ByVal myValue As String) As String
-        Dim tmpSelect As String = MyVorwahlDatabaseConnect
         Dim conn As New OleDbConnection
-        Dim Abmessungen_Cmd As New OleDbCommand
+        Dim Vorwahl_Cmd As New OleDbCommand
         Dim drOT As OleDbDataReader
         Dim tmp_Changed As Boolean = True
         Dim tmp_myValue As String
@@ -533,7 +532,7 @@ Partial Module mdlExporter
         Dim tmp_Counter As Integer = 1
         Try
 
-            conn.ConnectionString = tmpSelect
+            conn.ConnectionString = MyVorwahlDatabaseConnect
             conn.Open()
 
             ' Database errors are swallowed here and in the outer catch. The result then holds the
@@ -545,17 +544,17 @@ Partial Module mdlExporter
                     If I <= Len(myValue) Then
                         tmp_myValue = Mid(myValue, 1, I)
 
-                        Abmessungen_Cmd.Connection = conn
+                        Vorwahl_Cmd.Connection = conn
                         ' Top 1 returns at most one row, so each prefix length adds at most one to
                         ' tmp_Counter.
-                        Abmessungen_Cmd.CommandText =
+                        Vorwahl_Cmd.CommandText =
                                     "SELECT Top 1 * FROM sVorwahlen where ([Ortsnetzkennzahl] Like (?))"
-                        Abmessungen_Cmd.Parameters.Clear()
+                        Vorwahl_Cmd.Parameters.Clear()
                         ' OleDb binds ? placeholders by position and does not use the parameter
                         ' name. The trailing % turns the prefix into a starts-with match.
-                        Abmessungen_Cmd.Parameters.AddWithValue("@Ortsnetzkennzahl", tmp_myValue & "%")
+                        Vorwahl_Cmd.Parameters.AddWithValue("@Ortsnetzkennzahl", tmp_myValue & "%")
 
-                        drOT = Abmessungen_Cmd.ExecuteReader()
+                        drOT = Vorwahl_Cmd.ExecuteReader()
 
                         If drOT.HasRows Then
                             While drOT.Read

@@ -45,7 +45,7 @@ Partial Module mdlExporter
         Dim MyOriginal As String
         Dim MyCode As String
         Dim MyPhone As String
-        Dim mýLandvorwahl As String
+        Dim MyLandvorwahl As String
         Dim MyVorwahl As String
         Dim MyBlock As String
 
@@ -79,7 +79,7 @@ Partial Module mdlExporter
             If DBCheck Then
                 If Left(Wert, 1) = "+" Then
                     'Ihm Nummernkreis
-                    mýLandvorwahl = Left(Wert, 3)
+                    MyLandvorwahl = Left(Wert, 3)
                     ' A value shorter than three characters makes the length negative. Right then
                     ' throws, and the Catch returns the original or an empty string.
                     MyCode = Right(Wert, Len(Wert) - 3)
@@ -107,14 +107,14 @@ Partial Module mdlExporter
                     ' Every uppercase I, V and N in OutputFormat is a placeholder, and Replace
                     ' compares case-sensitively here. The inserted values hold only digits and
                     ' "+", so a later replacement never hits an earlier one.
-                    MyBlock = Replace(MyBlock, "I", mýLandvorwahl)
+                    MyBlock = Replace(MyBlock, "I", MyLandvorwahl)
                     MyBlock = Replace(MyBlock, "V", MyVorwahl)
                     MyBlock = Replace(MyBlock, "N", MyPhone)
                 Else
                     If Left(Wert, 2) = "00" Then
                         'Ihm Nummernkreis
                         MyCode = Right(Wert, Len(Wert) - 4)
-                        mýLandvorwahl = "+" & Mid(Wert, 3, 2)
+                        MyLandvorwahl = "+" & Mid(Wert, 3, 2)
                         MyVorwahl = FoundVorwahl(MyCode)
                         If Len(MyVorwahl) > 0 Then
                             MyPhone = Right(MyCode, Len(MyCode) - Len(MyVorwahl))
@@ -133,14 +133,14 @@ Partial Module mdlExporter
                         End If
 
                         MyBlock = OutputFormat
-                        MyBlock = Replace(MyBlock, "I", mýLandvorwahl)
+                        MyBlock = Replace(MyBlock, "I", MyLandvorwahl)
                         MyBlock = Replace(MyBlock, "V", MyVorwahl)
                         MyBlock = Replace(MyBlock, "N", MyPhone)
                     Else
                         ' A single leading 0 marks a domestic number: "+49" is assumed and the 0
                         ' is dropped.
                         If Left(Wert, 1) = "0" Then
-                            mýLandvorwahl = "+49"
+                            MyLandvorwahl = "+49"
                             MyCode = Right(Wert, Len(Wert) - 1)
                             MyVorwahl = FoundVorwahl(MyCode)
                             If Len(MyVorwahl) > 0 Then
@@ -160,11 +160,11 @@ Partial Module mdlExporter
                             End If
 
                             MyBlock = OutputFormat
-                            MyBlock = Replace(MyBlock, "I", mýLandvorwahl)
+                            MyBlock = Replace(MyBlock, "I", MyLandvorwahl)
                             MyBlock = Replace(MyBlock, "V", MyVorwahl)
                             MyBlock = Replace(MyBlock, "N", MyPhone)
                         Else
-                            mýLandvorwahl = "+49"
+                            MyLandvorwahl = "+49"
                             ' Adding "0" and cutting it off again leaves MyCode equal to Wert, so
                             ' a number without any prefix is also treated as "+49".
                             Wert = "0" & Wert
@@ -187,7 +187,7 @@ Partial Module mdlExporter
                             End If
 
                             MyBlock = OutputFormat
-                            MyBlock = Replace(MyBlock, "I", mýLandvorwahl)
+                            MyBlock = Replace(MyBlock, "I", MyLandvorwahl)
                             MyBlock = Replace(MyBlock, "V", MyVorwahl)
                             MyBlock = Replace(MyBlock, "N", MyPhone)
                         End If
@@ -198,7 +198,7 @@ Partial Module mdlExporter
                 If Len(Wert) > 5 Then
                     If Left(Wert, 1) = "+" Then
                         'Ihm Nummernkreis
-                        mýLandvorwahl = Left(Wert, 3)
+                        MyLandvorwahl = Left(Wert, 3)
                         MyCode = Right(Wert, Len(Wert) - 3)
                         Select Case Left(MyCode, 1)
                             Case "1"
@@ -216,7 +216,7 @@ Partial Module mdlExporter
                         End Select
 
                         MyBlock = OutputFormat
-                        MyBlock = Replace(MyBlock, "I", mýLandvorwahl)
+                        MyBlock = Replace(MyBlock, "I", MyLandvorwahl)
                         MyBlock = Replace(MyBlock, "V", MyVorwahl)
                         MyBlock = Replace(MyBlock, "N", MyPhone)
                     Else
@@ -224,7 +224,7 @@ Partial Module mdlExporter
                             'Ihm Nummernkreis
                             MyCode = Left(Wert, 4)
                             MyPhone = Right(Wert, Len(Wert) - 4)
-                            mýLandvorwahl = "+" & Mid(MyCode, 3, 2)
+                            MyLandvorwahl = "+" & Mid(MyCode, 3, 2)
                             ' Same split as the "+" case, taken from what follows the
                             ' four-character "00" prefix.
                             Select Case Left(MyPhone, 1)
@@ -241,7 +241,7 @@ Partial Module mdlExporter
                             End Select
 
                             MyBlock = OutputFormat
-                            MyBlock = Replace(MyBlock, "I", mýLandvorwahl)
+                            MyBlock = Replace(MyBlock, "I", MyLandvorwahl)
                             MyBlock = Replace(MyBlock, "V", MyVorwahl)
                             MyBlock = Replace(MyBlock, "N", MyPhone)
                         Else
@@ -255,24 +255,24 @@ Partial Module mdlExporter
                                     Select Case Mid(Wert, 2, 1)
                                         Case "1"
                                             'Deutsches Festnetz
-                                            mýLandvorwahl = "+49"
+                                            MyLandvorwahl = "+49"
                                             MyVorwahl = Mid(Wert, 2, 3)
                                             MyPhone = Right(Wert, Len(Wert) - 4)
                                         Case Else
                                             'Deutsches Festnetz
-                                            mýLandvorwahl = "+49"
+                                            MyLandvorwahl = "+49"
                                             MyVorwahl = Mid(Wert, 2, 4)
                                             MyPhone = Right(Wert, Len(Wert) - 5)
                                     End Select
                                 Case Else
                                     'Deutsches Festnetz
-                                    mýLandvorwahl = "+49"
+                                    MyLandvorwahl = "+49"
                                     MyVorwahl = Mid(Wert, 1, 4)
                                     MyPhone = Right(Wert, Len(Wert) - 4)
                             End Select
 
                             MyBlock = OutputFormat
-                            MyBlock = Replace(MyBlock, "I", mýLandvorwahl)
+                            MyBlock = Replace(MyBlock, "I", MyLandvorwahl)
                             MyBlock = Replace(MyBlock, "V", MyVorwahl)
                             MyBlock = Replace(MyBlock, "N", MyPhone)
 

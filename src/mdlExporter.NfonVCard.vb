@@ -54,7 +54,6 @@ Partial Module mdlExporter
             ' limit.
             If objOutlookKontaktItem Is Nothing Then
             Else
-                objOutlookKontaktItem = objItem
                 FrmMain.Button1.Select()
                 ' Pending window messages are processed during the loop, so the form and the list
                 ' keep updating.
@@ -252,7 +251,6 @@ Partial Module mdlExporter
             If objOutlookKontaktItem Is Nothing Then
             Else
 
-                objOutlookKontaktItem = objItem
                 FrmMain.Button1.Select()
                 Application.DoEvents()
                 Dim lvi As System.Windows.Forms.ListViewItem  'ListViewItem
@@ -265,8 +263,8 @@ Partial Module mdlExporter
 
                     objWriter.WriteLine("BEGIN:VCARD")
                     objWriter.WriteLine("VERSION:3.0")
-                    objWriter.WriteLine("N:" & Trim(objOutlookKontaktItem.LastName) & ";" & Trim(objOutlookKontaktItem.FirstName) & ";;" & Trim("") & ";")
-                    objWriter.WriteLine("FN:" & Trim(Trim("") & " " & Trim(objOutlookKontaktItem.FirstName) & " " & Trim(objOutlookKontaktItem.LastName)))
+                    objWriter.WriteLine("N:" & Trim(objOutlookKontaktItem.LastName) & ";" & Trim(objOutlookKontaktItem.FirstName) & ";;;")
+                    objWriter.WriteLine("FN:" & Trim(Trim(objOutlookKontaktItem.FirstName) & " " & Trim(objOutlookKontaktItem.LastName)))
 
                     If Trim(objOutlookKontaktItem.CompanyName) <> "" Then objWriter.WriteLine("ORG:" & Trim(objOutlookKontaktItem.CompanyName))
 
@@ -395,7 +393,6 @@ Partial Module mdlExporter
                 objOutlookKontaktItem = TryCast(objItem, Microsoft.Office.Interop.Outlook.ContactItem)
                 If objOutlookKontaktItem Is Nothing Then
                 Else
-                    objOutlookKontaktItem = objItem
                     FrmMain.Button1.Select()
                     Application.DoEvents()
 

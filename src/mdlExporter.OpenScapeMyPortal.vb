@@ -230,10 +230,10 @@ Partial Module mdlExporter
         Dim ContactItem As Outlook.ContactItem
         Dim OutlookKontaktName As String = ""
         Dim OpenscapeTelefonnummer As String = ""
-        Dim Dummy As Object
+        Dim olItem As Object
 
         Dim I As Long
-        Dim EindeKNr As Integer = 0
+        Dim ExtensionLaenge As Integer = 0
         Dim OutlookKontaktName_Format As String = ""
         Dim countdials As Integer = 0
         Dim nextdial As Integer = 1
@@ -249,9 +249,9 @@ Partial Module mdlExporter
         Openscape_Header(objWriter)
 
         I = 1 ' Nummerierung der Kontakte
-        For Each Dummy In olKontakte
-            If TypeOf Dummy Is Outlook.ContactItem Then
-                ContactItem = CType(Dummy, Outlook.ContactItem)
+        For Each olItem In olKontakte
+            If TypeOf olItem Is Outlook.ContactItem Then
+                ContactItem = CType(olItem, Outlook.ContactItem)
                 FrmMain.Button1.Select()
                 Application.DoEvents()
 
@@ -269,11 +269,11 @@ Partial Module mdlExporter
                     If OutlookKontaktName_Format <> "" Then
                         OpenscapeTelefonnummer = Get_Telefonnumber_Siemens(ContactItem.PrimaryTelephoneNumber, AddZero)
                         If OpenscapeTelefonnummer <> "" Then
-                            EindeKNr = Len(Extension1)
+                            ExtensionLaenge = Len(Extension1)
                             ' With a 3-character suffix the name keeps its first 13 characters,
                             ' giving 16 in all. A suffix longer than 16 makes Left throw, because
                             ' its length argument would be negative.
-                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - EindeKNr) & Extension1
+                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - ExtensionLaenge) & Extension1
                             With .Add(I)
                                 .SubItems.Add(OutlookKontaktName)               'Kontaktname                   Spalte 1
                                 .SubItems.Add(OpenscapeTelefonnummer)           'Telefonnummer                 Spalte 2
@@ -286,8 +286,8 @@ Partial Module mdlExporter
 
                         OpenscapeTelefonnummer = Get_Telefonnumber_Siemens(ContactItem.BusinessTelephoneNumber, AddZero)
                         If OpenscapeTelefonnummer <> "" Then
-                            EindeKNr = Len(Extension2)
-                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - EindeKNr) & Extension2
+                            ExtensionLaenge = Len(Extension2)
+                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - ExtensionLaenge) & Extension2
                             With .Add(I)
                                 .SubItems.Add(OutlookKontaktName)               'Kontaktname                   Spalte 1
                                 .SubItems.Add(OpenscapeTelefonnummer)           'Telefonnummer                 Spalte 2
@@ -300,8 +300,8 @@ Partial Module mdlExporter
 
                         OpenscapeTelefonnummer = Get_Telefonnumber_Siemens(ContactItem.Business2TelephoneNumber, AddZero)
                         If OpenscapeTelefonnummer <> "" Then
-                            EindeKNr = Len(Extension3)
-                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - EindeKNr) & Extension3
+                            ExtensionLaenge = Len(Extension3)
+                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - ExtensionLaenge) & Extension3
                             With .Add(I)
                                 .SubItems.Add(OutlookKontaktName)               'Kontaktname                   Spalte 1
                                 .SubItems.Add(OpenscapeTelefonnummer)           'Telefonnummer                 Spalte 2
@@ -314,8 +314,8 @@ Partial Module mdlExporter
 
                         OpenscapeTelefonnummer = Get_Telefonnumber_Siemens(ContactItem.HomeTelephoneNumber, AddZero)
                         If OpenscapeTelefonnummer <> "" Then
-                            EindeKNr = Len(Extension4)
-                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - EindeKNr) & Extension4
+                            ExtensionLaenge = Len(Extension4)
+                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - ExtensionLaenge) & Extension4
                             With .Add(I)
                                 .SubItems.Add(OutlookKontaktName)               'Kontaktname                   Spalte 1
                                 .SubItems.Add(OpenscapeTelefonnummer)           'Telefonnummer                 Spalte 2
@@ -328,8 +328,8 @@ Partial Module mdlExporter
 
                         OpenscapeTelefonnummer = Get_Telefonnumber_Siemens(ContactItem.Home2TelephoneNumber, AddZero)
                         If OpenscapeTelefonnummer <> "" Then
-                            EindeKNr = Len(Extension5)
-                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - EindeKNr) & Extension5
+                            ExtensionLaenge = Len(Extension5)
+                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - ExtensionLaenge) & Extension5
                             With .Add(I)
                                 .SubItems.Add(OutlookKontaktName)               'Kontaktname                   Spalte 1
                                 .SubItems.Add(OpenscapeTelefonnummer)           'Telefonnummer                 Spalte 2
@@ -342,8 +342,8 @@ Partial Module mdlExporter
 
                         OpenscapeTelefonnummer = Get_Telefonnumber_Siemens(ContactItem.MobileTelephoneNumber, AddZero)
                         If OpenscapeTelefonnummer <> "" Then
-                            EindeKNr = Len(Extension6)
-                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - EindeKNr) & Extension6
+                            ExtensionLaenge = Len(Extension6)
+                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - ExtensionLaenge) & Extension6
                             With .Add(I)
                                 .SubItems.Add(OutlookKontaktName)               'Kontaktname                   Spalte 1
                                 .SubItems.Add(OpenscapeTelefonnummer)           'Telefonnummer                 Spalte 2
@@ -356,8 +356,8 @@ Partial Module mdlExporter
 
                         OpenscapeTelefonnummer = Get_Telefonnumber_Siemens(ContactItem.CompanyMainTelephoneNumber, AddZero)
                         If OpenscapeTelefonnummer <> "" Then
-                            EindeKNr = Len(Extension7)
-                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - EindeKNr) & Extension7
+                            ExtensionLaenge = Len(Extension7)
+                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - ExtensionLaenge) & Extension7
                             With .Add(I)
                                 .SubItems.Add(OutlookKontaktName)               'Kontaktname                   Spalte 1
                                 .SubItems.Add(OpenscapeTelefonnummer)           'Telefonnummer                 Spalte 2
@@ -370,8 +370,8 @@ Partial Module mdlExporter
 
                         OpenscapeTelefonnummer = Get_Telefonnumber_Siemens(ContactItem.OtherTelephoneNumber, AddZero)
                         If OpenscapeTelefonnummer <> "" Then
-                            EindeKNr = Len(Extension8)
-                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - EindeKNr) & Extension8
+                            ExtensionLaenge = Len(Extension8)
+                            OutlookKontaktName = Left(OutlookKontaktName_Format, laenge - ExtensionLaenge) & Extension8
                             With .Add(I)
                                 .SubItems.Add(OutlookKontaktName)               'Kontaktname                   Spalte 1
                                 .SubItems.Add(OpenscapeTelefonnummer)           'Telefonnummer                 Spalte 2
@@ -397,7 +397,7 @@ Partial Module mdlExporter
                 Call ProgressBarValue()
                 FrmMain.ToolStripStatusLabel1.Text = CStr(I)
             End If
-        Next Dummy
+        Next olItem
 
         Call Openscape_Footer(objWriter)
         objWriter.Close()
@@ -421,7 +421,7 @@ Partial Module mdlExporter
         Dim business_telefonnummer As String = ""
         Dim home_telefonnummer As String = ""
         Dim mobile_telefonnummer As String = ""
-        Dim Dummy As Object
+        Dim olItem As Object
 
         Dim I As Long
         Dim countdials As Integer = 0
@@ -449,9 +449,9 @@ Partial Module mdlExporter
         objWriter.WriteLine(strLine)
 
         I = 1 ' Nummerierung der Kontakte
-        For Each Dummy In olKontakte
-            If TypeOf Dummy Is Outlook.ContactItem Then
-                ContactItem = CType(Dummy, Outlook.ContactItem)
+        For Each olItem In olKontakte
+            If TypeOf olItem Is Outlook.ContactItem Then
+                ContactItem = CType(olItem, Outlook.ContactItem)
                 FrmMain.Button1.Select()
                 Application.DoEvents()
 
@@ -497,7 +497,7 @@ Partial Module mdlExporter
                 Call ProgressBarValue()
                 FrmMain.ToolStripStatusLabel1.Text = CStr(I)
             End If
-        Next Dummy
+        Next olItem
 
         objWriter.Close()
         Outlook_To_MyPortalSmart = I

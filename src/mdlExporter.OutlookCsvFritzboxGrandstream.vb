@@ -10,7 +10,7 @@ Partial Module mdlExporter
                                            ByVal NamensFormat As String, _
                                            ByVal Formatiere As Boolean, ByVal FileFormat As String) As Long
         Dim olContact As Outlook.ContactItem
-        Dim Name, Telefonnummer, CSVSting As String
+        Dim Name, Telefonnummer, CSVString As String
         Dim Zaehler As Long
         Dim objItem As Object
         Name = "" : Telefonnummer = ""
@@ -39,18 +39,18 @@ Partial Module mdlExporter
 
         ' The writer opened above appends. Exporting again into an existing file adds a second
         ' header and the new rows after the old content.
-        CSVSting = ""
+        CSVString = ""
         ' The 39 names here must match the 39 values each row appends below, in the same order.
         ' Adding or moving a column means changing both places.
-        CSVSting = CSVSting & "Title;FirstName;MiddleName;LastName;Suffix;CompanyName;Department;JobTitle;BusinessAddressStreet;BusinessAddressCity;BusinessAddressState" & _
+        CSVString = CSVString & "Title;FirstName;MiddleName;LastName;Suffix;CompanyName;Department;JobTitle;BusinessAddressStreet;BusinessAddressCity;BusinessAddressState" & _
                     ";BusinessAddressPostalCode;BusinessAddressCountry;HomeAddressStreet;HomeAddressCity"
-        CSVSting = CSVSting & ";HomeAddressState;HomeAddressPostalCode;HomeAddressCountry;AssistantTelephoneNumber;BusinessFaxNumber" & _
+        CSVString = CSVString & ";HomeAddressState;HomeAddressPostalCode;HomeAddressCountry;AssistantTelephoneNumber;BusinessFaxNumber" & _
                           ";BusinessTelephoneNumber;Business2TelephoneNumber;CarTelephoneNumber" & _
                           ";CompanyMainTelephoneNumber;HomeFaxNumber;HomeTelephoneNumber" & _
                           ";Home2TelephoneNumber"
-        CSVSting = CSVSting & ";MobileTelephoneNumber;OtherFaxNumber;OtherTelephoneNumber;PagerNumber;PrimaryTelephoneNumber;Profession" & _
+        CSVString = CSVString & ";MobileTelephoneNumber;OtherFaxNumber;OtherTelephoneNumber;PagerNumber;PrimaryTelephoneNumber;Profession" & _
                     ";Email1Address;Email2Address;Email3Address;Birthday;Gender;WebPage"
-        Ausgabedatei.WriteLine(CSVSting)
+        Ausgabedatei.WriteLine(CSVString)
         Zaehler = 1
 
         For Each objItem In olKontakte
@@ -71,88 +71,88 @@ Partial Module mdlExporter
                         ' Only the Title read is guarded. If it throws, the first column is left
                         ' empty and the row still gets all its fields.
                         Try
-                            CSVSting = Get_CSV_Value(olContact.Title)
+                            CSVString = Get_CSV_Value(olContact.Title)
                         Catch
-                            CSVSting = ""
+                            CSVString = ""
                         End Try
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.FirstName)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.MiddleName)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.LastName)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.Suffix)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.CompanyName)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.Department)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.JobTitle)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.BusinessAddressStreet)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.BusinessAddressCity)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.BusinessAddressState)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.BusinessAddressPostalCode)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.BusinessAddressCountry)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.HomeAddressStreet)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.HomeAddressCity)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.HomeAddressState)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.HomeAddressPostalCode)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.HomeAddressCountry)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.FirstName)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.MiddleName)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.LastName)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.Suffix)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.CompanyName)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.Department)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.JobTitle)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.BusinessAddressStreet)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.BusinessAddressCity)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.BusinessAddressState)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.BusinessAddressPostalCode)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.BusinessAddressCountry)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.HomeAddressStreet)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.HomeAddressCity)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.HomeAddressState)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.HomeAddressPostalCode)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.HomeAddressCountry)
                         ' Only eight of these numbers also go into the list view: business,
                         ' business 2, company main, home, home 2, mobile, other and primary.
                         ' Assistant, car, pager and the fax numbers go to the file only.
                         Telefonnummer = Get_Telefonnumber(olContact.AssistantTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         Telefonnummer = Get_Telefonnumber(olContact.BusinessFaxNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         Telefonnummer = Get_Telefonnumber(olContact.BusinessTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(olContact.Business2TelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(olContact.CarTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         Telefonnummer = Get_Telefonnumber(olContact.CompanyMainTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(olContact.HomeFaxNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         Telefonnummer = Get_Telefonnumber(olContact.HomeTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(olContact.Home2TelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(olContact.MobileTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(olContact.OtherFaxNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         Telefonnummer = Get_Telefonnumber(olContact.OtherTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(olContact.PagerNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         Telefonnummer = Get_Telefonnumber(olContact.PrimaryTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.Profession)
-                        CSVSting = CSVSting & ";" & ValidateEmail(olContact.Email1Address)
-                        CSVSting = CSVSting & ";" & ValidateEmail(olContact.Email2Address)
-                        CSVSting = CSVSting & ";" & ValidateEmail(olContact.Email3Address)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.Profession)
+                        CSVString = CSVString & ";" & ValidateEmail(olContact.Email1Address)
+                        CSVString = CSVString & ";" & ValidateEmail(olContact.Email2Address)
+                        CSVString = CSVString & ";" & ValidateEmail(olContact.Email3Address)
                         Try
                             ' Outlook stores "no birthday" as 1 January 4501. A failing read also
                             ' writes an empty column, so the row keeps all 39 fields.
                             If olContact.Birthday = #1/1/4501# Then
-                                CSVSting = CSVSting & ";"
+                                CSVString = CSVString & ";"
                             Else
-                                CSVSting = CSVSting & ";" & CDate(olContact.Birthday.ToString)
+                                CSVString = CSVString & ";" & olContact.Birthday
                             End If
 
                         Catch
-                            CSVSting = CSVSting & ";"
+                            CSVString = CSVString & ";"
                         End Try
                         ' Gender is an enum, so CStr writes its numeric value, not its name.
-                        CSVSting = CSVSting & ";" & CStr(olContact.Gender)
-                        CSVSting = CSVSting & ";" & Get_CSV_Value(olContact.WebPage)
+                        CSVString = CSVString & ";" & CStr(olContact.Gender)
+                        CSVString = CSVString & ";" & Get_CSV_Value(olContact.WebPage)
                         ' The row is written before the trial and cancel checks, so a trial run
                         ' writes exactly 20 rows and a cancel still completes the current row.
-                        Ausgabedatei.WriteLine(CSVSting)
+                        Ausgabedatei.WriteLine(CSVString)
                     End With
                     '----------------------------------------------
 
@@ -193,7 +193,7 @@ meinederror:
     Public Function Outlook_To_Simple(ByVal DateiOut As String, ByVal olKontakte As Outlook.Items, _
                                            ByVal Teilnehmer As String, ByVal OutputFormat As String, ByVal NamensFormat As String, _
                                            ByVal Formatiere As Boolean, ByVal FileFormat As String) As Long
-        Dim CSVSting, Name, Telefonnummer As String
+        Dim CSVString, Name, Telefonnummer As String
         Dim Zaehler As Long
         Name = "" : Telefonnummer = ""
         If Len(OutputFormat) = 0 Then OutputFormat = "I (V) N"
@@ -216,8 +216,8 @@ meinederror:
 
         ' Nine columns. Each row below appends the name and eight numbers in this order, and the
         ' list view gets them in the same order.
-        CSVSting = "displayName;PrimaryTelephoneNumber;BusinessTelephoneNumber;Business2TelephoneNumber;HomeTelephoneNumber;Home2TelephoneNumber;MobileTelephoneNumber;CompanyMainTelephoneNumber;OtherTelephoneNumber"
-        Ausgabedatei.WriteLine(CSVSting)
+        CSVString = "displayName;PrimaryTelephoneNumber;BusinessTelephoneNumber;Business2TelephoneNumber;HomeTelephoneNumber;Home2TelephoneNumber;MobileTelephoneNumber;CompanyMainTelephoneNumber;OtherTelephoneNumber"
+        Ausgabedatei.WriteLine(CSVString)
         Zaehler = 1
         Dim objItem As Object
         For Each objItem In olKontakte
@@ -230,35 +230,35 @@ meinederror:
 
                     With .ListView1.Items.Add(CStr(Zaehler))
                         Name = Formatiere_OutlookKontakt(objKontakt, NamensFormat)
-                        CSVSting = Name
+                        CSVString = Name
                         .SubItems.Add(Name)
                         Telefonnummer = Get_Telefonnumber(objKontakt.PrimaryTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(objKontakt.BusinessTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(objKontakt.Business2TelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(objKontakt.HomeTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(objKontakt.Home2TelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(objKontakt.MobileTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(objKontakt.CompanyMainTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         Telefonnummer = Get_Telefonnumber(objKontakt.OtherTelephoneNumber, SVorwahlenExist, OutputFormat, Formatiere, True)
-                        CSVSting = CSVSting & ";" & Telefonnummer
+                        CSVString = CSVString & ";" & Telefonnummer
                         .SubItems.Add(Telefonnummer)
                         ' The row is written before the trial and cancel checks, so a trial run
                         ' writes exactly 20 rows.
-                        Ausgabedatei.WriteLine(CSVSting)
+                        Ausgabedatei.WriteLine(CSVString)
                     End With
                     '----------------------------------------------
 
@@ -288,14 +288,13 @@ meinederror:
         Dim Pfad As String
         Dim Pfad2 As String = ""
         Dim PictureFilename = ""
-        Dim myWithPicture As Boolean = WithPicture
         Dim FritzPicturesPfad As String = "file:///var/InternerSpeicher/FRITZ/fonpix-custom/"
 
         If Len(OutputFormat) = 0 Then OutputFormat = "I (V) N"
 
         Pfad = ExtractFilePath(DateiOut)
 
-        If myWithPicture Then
+        If WithPicture Then
             If PictureFolder <> "" Then
                 If Create_Folder(AddBackslash(Pfad, "\"c) & PictureFolder) Then
                     Pfad2 = AddBackslash(Pfad, "\"c) & PictureFolder
@@ -364,7 +363,7 @@ meinederror:
                             ' still give well-formed XML.
                             objXMLdocument.WriteString(Trim(Name))
                             objXMLdocument.WriteEndElement()
-                            If myWithPicture Then
+                            If WithPicture Then
                                 ' Spaces are removed from the name. Two contacts whose names match
                                 ' after that get the same picture file name.
                                 PictureFilename = Replace(CheckDateiname(Name), " ", "") & "-0.jpg"
@@ -442,7 +441,7 @@ meinederror:
         objXMLdocument.Flush()              ' Flush the created document
         objXMLdocument.Close()              ' Close the instance of document
         '---------------------------------------------------------
-        If myWithPicture Then
+        If WithPicture Then
             ' ContactPicture.jpg is removed from the picture folder after the loop. No imageURL
             ' refers to that name, since every written picture name ends in -0.jpg.
             If File_Exist(AddBackslash(Pfad2, "\"c) & "ContactPicture.jpg") Then File_Delete(AddBackslash(Pfad2, "\"c) & "ContactPicture.jpg")
@@ -676,7 +675,7 @@ meinederror:
             Try
                 System.IO.Directory.CreateDirectory(myPath)
                 Return True
-            Catch myExcption As Exception
+            Catch ex As Exception
                 Return False
             End Try
         Else

@@ -50,8 +50,6 @@ Partial Module mdlExporter
 	  AddZero As Boolean) As Long
 
         Dim sName As String = ""
-        Dim sNumber As String = ""
-        Dim SpecialFolderPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
         Dim enc As Encoding
         Dim Row As Long
 
@@ -73,19 +71,18 @@ Partial Module mdlExporter
         Application.DoEvents()
         ' Append mode: an existing file keeps its content and gets this header line again after
         ' it.
-        Dim writer_vcard As StreamWriter = New StreamWriter(DateiOut, True, enc)
+        Dim writer_csv As StreamWriter = New StreamWriter(DateiOut, True, enc)
 
         'Header Zeile schreiben
         Dim ts As String = "displayName;destination;visibleFor"
-        writer_vcard.WriteLine(ts)
+        writer_csv.WriteLine(ts)
 
         Row = 1
         For Each myItem As Object In olKontakte
             ' Items that are not contacts, such as distribution lists, are skipped without
             ' touching Row or the progress bar.
-            Dim myOutLookEntry As Outlook.ContactItem = TryCast(myItem, Outlook.ContactItem)
-            If myOutLookEntry IsNot Nothing Then
-                Dim oItem As Outlook.ContactItem = CType(myItem, Outlook.ContactItem)
+            Dim oItem As Outlook.ContactItem = TryCast(myItem, Outlook.ContactItem)
+            If oItem IsNot Nothing Then
 
                 FrmMain.Button1.Select()
                 Application.DoEvents()
@@ -105,7 +102,7 @@ Partial Module mdlExporter
                         End With
                         ' Fields are joined with ";" without quoting, so a ";" in a name or suffix
                         ' adds a field.
-                        writer_vcard.WriteLine(sName & CustomerSubString("PT") & ";" & strTNumber & ";" & Teilnehmer)
+                        writer_csv.WriteLine(sName & CustomerSubString("PT") & ";" & strTNumber & ";" & Teilnehmer)
                     End If
 
                     'Bussines Telefonnummer
@@ -116,7 +113,7 @@ Partial Module mdlExporter
                             .SubItems.Add(strTNumber)
                             .SubItems.Add(Teilnehmer)
                         End With
-                        writer_vcard.WriteLine(sName & CustomerSubString("BT") & ";" & strTNumber & ";" & Teilnehmer)
+                        writer_csv.WriteLine(sName & CustomerSubString("BT") & ";" & strTNumber & ";" & Teilnehmer)
                     End If
 
                     'Bussines 2 Telefonnummer
@@ -127,7 +124,7 @@ Partial Module mdlExporter
                             .SubItems.Add(strTNumber)
                             .SubItems.Add(Teilnehmer)
                         End With
-                        writer_vcard.WriteLine(sName & CustomerSubString("BT2") & ";" & strTNumber & ";" & Teilnehmer)
+                        writer_csv.WriteLine(sName & CustomerSubString("BT2") & ";" & strTNumber & ";" & Teilnehmer)
                     End If
 
                     'Privat Telefonnummer
@@ -138,7 +135,7 @@ Partial Module mdlExporter
                             .SubItems.Add(strTNumber)
                             .SubItems.Add(Teilnehmer)
                         End With
-                        writer_vcard.WriteLine(sName & CustomerSubString("HT") & ";" & strTNumber & ";" & Teilnehmer)
+                        writer_csv.WriteLine(sName & CustomerSubString("HT") & ";" & strTNumber & ";" & Teilnehmer)
                     End If
 
                     'Privat 2 Telefonnummer
@@ -149,7 +146,7 @@ Partial Module mdlExporter
                             .SubItems.Add(strTNumber)
                             .SubItems.Add(Teilnehmer)
                         End With
-                        writer_vcard.WriteLine(sName & CustomerSubString("HT2") & ";" & strTNumber & ";" & Teilnehmer)
+                        writer_csv.WriteLine(sName & CustomerSubString("HT2") & ";" & strTNumber & ";" & Teilnehmer)
                     End If
 
                     'Mobile Telefonnummer
@@ -160,7 +157,7 @@ Partial Module mdlExporter
                             .SubItems.Add(strTNumber)
                             .SubItems.Add(Teilnehmer)
                         End With
-                        writer_vcard.WriteLine(sName & CustomerSubString("MT") & ";" & strTNumber & ";" & Teilnehmer)
+                        writer_csv.WriteLine(sName & CustomerSubString("MT") & ";" & strTNumber & ";" & Teilnehmer)
                     End If
 
                     'Firmen Telefonnummer
@@ -171,7 +168,7 @@ Partial Module mdlExporter
                             .SubItems.Add(strTNumber)
                             .SubItems.Add(Teilnehmer)
                         End With
-                        writer_vcard.WriteLine(sName & CustomerSubString("CT") & ";" & strTNumber & ";" & Teilnehmer)
+                        writer_csv.WriteLine(sName & CustomerSubString("CT") & ";" & strTNumber & ";" & Teilnehmer)
                     End If
 
                     'Sonstige Telefonnummer
@@ -182,7 +179,7 @@ Partial Module mdlExporter
                             .SubItems.Add(strTNumber)
                             .SubItems.Add(Teilnehmer)
                         End With
-                        writer_vcard.WriteLine(sName & CustomerSubString("OT") & ";" & strTNumber & ";" & Teilnehmer)
+                        writer_csv.WriteLine(sName & CustomerSubString("OT") & ";" & strTNumber & ";" & Teilnehmer)
                     End If
                 End With
 
@@ -206,7 +203,7 @@ Partial Module mdlExporter
         Next myItem
 
 ExitFunc:
-        writer_vcard.Close()
+        writer_csv.Close()
 
         Outlook_To_Siemens = Row
 
@@ -226,7 +223,6 @@ ExitFunc:
         ) As Long
 
         Dim sName As String = ""
-        Dim sNumber As String = ""
         Dim Row As Long
         Dim enc As Encoding
 
@@ -244,11 +240,11 @@ ExitFunc:
             enc = Encoding.Default
         End If
         Application.DoEvents()
-        Dim writer_vcard As StreamWriter = New StreamWriter(DateiOut, True, enc)
+        Dim writer_csv As StreamWriter = New StreamWriter(DateiOut, True, enc)
 
         'Header Zeile schreiben
         Dim ts As String = "displayName;destination"
-        writer_vcard.WriteLine(ts)
+        writer_csv.WriteLine(ts)
 
         Row = 1
         For Each myItem As Object In olKontakte
@@ -269,7 +265,7 @@ ExitFunc:
                             .SubItems.Add(strTNumber)
                         End With
 
-                        writer_vcard.WriteLine(sName & CustomerSubString("PT") & ";" & strTNumber)
+                        writer_csv.WriteLine(sName & CustomerSubString("PT") & ";" & strTNumber)
                     End If
 
                     'Bussines Telefonnummer
@@ -280,7 +276,7 @@ ExitFunc:
                             .SubItems.Add(strTNumber)
                         End With
 
-                        writer_vcard.WriteLine(sName & CustomerSubString("BT") & ";" & strTNumber)
+                        writer_csv.WriteLine(sName & CustomerSubString("BT") & ";" & strTNumber)
                     End If
 
                     'Bussines 2 Telefonnummer
@@ -291,7 +287,7 @@ ExitFunc:
                             .SubItems.Add(strTNumber)
                         End With
 
-                        writer_vcard.WriteLine(sName & CustomerSubString("BT2") & ";" & strTNumber)
+                        writer_csv.WriteLine(sName & CustomerSubString("BT2") & ";" & strTNumber)
                     End If
 
                     'Home Telefonnummer
@@ -302,7 +298,7 @@ ExitFunc:
                             .SubItems.Add(strTNumber)
                         End With
 
-                        writer_vcard.WriteLine(sName & CustomerSubString("HT") & ";" & strTNumber)
+                        writer_csv.WriteLine(sName & CustomerSubString("HT") & ";" & strTNumber)
                     End If
 
                     'Home 2 Telefonnummer
@@ -313,7 +309,7 @@ ExitFunc:
                             .SubItems.Add(strTNumber)
                         End With
 
-                        writer_vcard.WriteLine(sName & CustomerSubString("HT2") & ";" & strTNumber)
+                        writer_csv.WriteLine(sName & CustomerSubString("HT2") & ";" & strTNumber)
                     End If
 
                     'Mobile Telefonnummer
@@ -323,7 +319,7 @@ ExitFunc:
                             .SubItems.Add(sName & CustomerSubString("MT"))
                             .SubItems.Add(strTNumber)
                         End With
-                        writer_vcard.WriteLine(sName & CustomerSubString("MT") & ";" & strTNumber)
+                        writer_csv.WriteLine(sName & CustomerSubString("MT") & ";" & strTNumber)
                     End If
 
                     'Firmen Telefonnummer
@@ -334,7 +330,7 @@ ExitFunc:
                             .SubItems.Add(strTNumber)
                         End With
 
-                        writer_vcard.WriteLine(sName & CustomerSubString("CT") & ";" & strTNumber)
+                        writer_csv.WriteLine(sName & CustomerSubString("CT") & ";" & strTNumber)
                     End If
 
                     'Sonstige Telefonnummer
@@ -345,7 +341,7 @@ ExitFunc:
                             .SubItems.Add(strTNumber)
                         End With
 
-                        writer_vcard.WriteLine(sName & CustomerSubString("OT") & ";" & strTNumber)
+                        writer_csv.WriteLine(sName & CustomerSubString("OT") & ";" & strTNumber)
                     End If
                 End With
 
@@ -362,7 +358,7 @@ ExitFunc:
         Next myItem
 
 ExitFunc:
-        writer_vcard.Close()
+        writer_csv.Close()
 
         Outlook_To_CSV = Row
 
@@ -402,18 +398,17 @@ ExitFunc:
 		End If
 
 		Application.DoEvents()
-		Dim writer_vcard As StreamWriter = New StreamWriter(DateiOut, True, enc)
+		Dim writer_csv As StreamWriter = New StreamWriter(DateiOut, True, enc)
 
 		'Add CSV Header
 		Dim ts As String = "; Panasonic Communications Co., Ltd. Phonebook DECT Version 2.00"
 		' Written on every call, so appending to an existing file repeats this line.
-		writer_vcard.WriteLine(ts)
+		writer_csv.WriteLine(ts)
 
         Row = 1
 		For Each myItem As Object In olKontakte
-            Dim myOutLookEntry As Outlook.ContactItem = TryCast(myItem, Outlook.ContactItem)
-            If myOutLookEntry IsNot Nothing Then
-                Dim oItem As Outlook.ContactItem = CType(myItem, Outlook.ContactItem)
+            Dim oItem As Outlook.ContactItem = TryCast(myItem, Outlook.ContactItem)
+            If oItem IsNot Nothing Then
                 FrmMain.Button1.Select()
                 Application.DoEvents()
                 With FrmMain.ListView1.Items
@@ -478,7 +473,7 @@ ExitFunc:
 						End If
 					End If
 
-					writer_vcard.WriteLine(ts)
+					writer_csv.WriteLine(ts)
                 End With
 ' Reached both after writing and when skipping. A skipped contact still goes through the trial,
 ' cancel and progress steps.
@@ -501,7 +496,7 @@ CsvSkip1:
         Next myItem
 
 ExitFunc:
-        writer_vcard.Close()
+        writer_csv.Close()
 
         Outlook_To_Panasonic = Row
 
@@ -545,14 +540,13 @@ ExitFunc:
         End If
 
         Application.DoEvents()
-        Dim writer_vcard As StreamWriter = New StreamWriter(DateiOut, True, enc)
+        Dim writer_csv As StreamWriter = New StreamWriter(DateiOut, True, enc)
         Dim RowFields As String = ""
 
         Row = 1
         For Each myItem As Object In olKontakte
-            Dim myOutLookEntry As Outlook.ContactItem = TryCast(myItem, Outlook.ContactItem)
-            If myOutLookEntry IsNot Nothing Then
-                Dim oItem As Outlook.ContactItem = CType(myItem, Outlook.ContactItem)
+            Dim oItem As Outlook.ContactItem = TryCast(myItem, Outlook.ContactItem)
+            If oItem IsNot Nothing Then
                 FrmMain.Button1.Select()
                 Application.DoEvents()
                 With FrmMain.ListView1.Items
@@ -602,19 +596,19 @@ ExitFunc:
                         If sNumber(0) <> "" Then
                             RowFields = """" & sName & """,""" & sNumber(0) & """,""" & """,""" & """,""" & sName & """,""" & """,""" & """,""" & """,""" & """,""" _
                                 & """,""" & """,""" & """,""false"",""" & """,""home"",""" & """"
-                            writer_vcard.WriteLine(RowFields)
+                            writer_csv.WriteLine(RowFields)
                         End If
 
                         If sNumber(1) <> "" Then
                             RowFields = """" & sName & """,""" & sNumber(1) & """,""" & """,""" & """,""" & sName & """,""" & """,""" & """,""" & """,""" & """,""" _
                                 & """,""" & """,""" & """,""false"",""" & """,""work"",""" & """"
-                            writer_vcard.WriteLine(RowFields)
+                            writer_csv.WriteLine(RowFields)
                         End If
 
                         If sNumber(2) <> "" Then
                             RowFields = """" & sName & """,""" & sNumber(2) & """,""" & """,""" & """,""" & sName & """,""" & """,""" & """,""" & """,""" & """,""" _
                                 & """,""" & """,""" & """,""false"",""" & """,""mobile"",""" & """"
-                            writer_vcard.WriteLine(RowFields)
+                            writer_csv.WriteLine(RowFields)
                         End If
                     ElseIf PrimaryCount > 1 Then
                         ' The MASTER row takes its type word from the first non-empty slot in the
@@ -631,7 +625,7 @@ ExitFunc:
                                 & """,""" & """,""" & """,""false"",""" & """,""mobile"",""" & """"
                         End If
 
-                        writer_vcard.WriteLine(RowFields)
+                        writer_csv.WriteLine(RowFields)
 
                         ' Member rows leave the name empty, put "Member_Alias" in the fifth field
                         ' and sMasterID in the sixth, and must keep the same field layout as the
@@ -639,19 +633,19 @@ ExitFunc:
                         If sNumber(0) <> "" Then
                             RowFields = """" & """,""" & sNumber(0) & """,""" & """,""" & """,""" & "Member_Alias" & """,""" & sMasterID & """,""" & """,""" & """,""" & """,""" & """,""" _
                                 & """,""" & """,""false"",""" & """,""home"",""" & """"
-                            writer_vcard.WriteLine(RowFields)
+                            writer_csv.WriteLine(RowFields)
                         End If
 
                         If sNumber(1) <> "" Then
                             RowFields = """" & """,""" & sNumber(1) & """,""" & """,""" & """,""" & "Member_Alias" & """,""" & sMasterID & """,""" & """,""" & """,""" & """,""" & """,""" _
                                 & """,""" & """,""false"",""" & """,""work"",""" & """"
-                            writer_vcard.WriteLine(RowFields)
+                            writer_csv.WriteLine(RowFields)
                         End If
 
                         If sNumber(2) <> "" Then
                             RowFields = """" & """,""" & sNumber(2) & """,""" & """,""" & """,""" & "Member_Alias" & """,""" & sMasterID & """,""" & """,""" & """,""" & """,""" & """,""" _
                                 & """,""" & """,""false"",""" & """,""mobile"",""" & """"
-                            writer_vcard.WriteLine(RowFields)
+                            writer_csv.WriteLine(RowFields)
                         End If
                     End If
 
@@ -679,7 +673,7 @@ CsvSkip1:
         Next myItem
 
 ExitFunc:
-        writer_vcard.Close()
+        writer_csv.Close()
 
         Outlook_To_SnomV8 = Row
 

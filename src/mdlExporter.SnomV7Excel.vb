@@ -32,13 +32,13 @@ Partial Module mdlExporter
             oFileEncoding = Encoding.Default
         End If
         System.Windows.Forms.Application.DoEvents()
-        Dim objRichTextFile As StreamWriter
+        Dim objWriter As StreamWriter
         ' The file is opened in append mode. An existing file keeps its old lines and gets a
         ' second header row after them.
-        objRichTextFile = New StreamWriter(DateiOut, True, oFileEncoding)
-        Dim Zeile_Int As String
-            Zeile_Int = """Name"",""Number"""
-            objRichTextFile.WriteLine(Zeile_Int)
+        objWriter = New StreamWriter(DateiOut, True, oFileEncoding)
+        Dim Zeile As String
+            Zeile = """Name"",""Number"""
+            objWriter.WriteLine(Zeile)
 
         ' The counter is the number of the next list row, and it is also the return value. With 3
         ' contacts that have numbers and no early stop, the rows are 1, 2 and 3 and the function
@@ -49,7 +49,6 @@ Partial Module mdlExporter
         For Each olKontakt In olKontakte
             oEintrag = TryCast(olKontakt, ContactItem)
             If oEintrag IsNot Nothing Then
-            oEintrag = olKontakt
             ' DoEvents processes pending window messages, so the form stays responsive and clicks
             ' reach it while the loop runs.
             FrmMain.Button1.Select()
@@ -78,20 +77,19 @@ Partial Module mdlExporter
                     If strTelefon(0) <> "" Then
                     ' Each number gets its own line, with the name suffixed H for home, W for
                     ' business and M for mobile, e.g. "Anna Berg H","0301234".
-                    Zeile_Int = """" & strName & " H"",""" & strTelefon(0) & """"
-                    objRichTextFile.WriteLine(Zeile_Int)
+                    Zeile = """" & strName & " H"",""" & strTelefon(0) & """"
+                    objWriter.WriteLine(Zeile)
                     End If
                     If strTelefon(1) <> "" Then
-                    Zeile_Int = """" & strName & " W"",""" & strTelefon(1) & """"
-                    objRichTextFile.WriteLine(Zeile_Int)
+                    Zeile = """" & strName & " W"",""" & strTelefon(1) & """"
+                    objWriter.WriteLine(Zeile)
                     End If
                     If strTelefon(2) <> "" Then
-                    Zeile_Int = """" & strName & " M"",""" & strTelefon(2) & """"
-                    objRichTextFile.WriteLine(Zeile_Int)
+                    Zeile = """" & strName & " M"",""" & strTelefon(2) & """"
+                    objWriter.WriteLine(Zeile)
                     End If
 
                 End If
-                LView = Nothing
                 ' In a trial, the loop exits once the 20th listed contact has been written, before
                 ' the counter would move to 21.
                 If Trial = True Then
@@ -111,7 +109,7 @@ Partial Module mdlExporter
             End If
         Next
         ' Closing the writer flushes the buffered lines to the file.
-        objRichTextFile.Close()
+        objWriter.Close()
         Outlook_To_SnomV7 = Zaehler_Outlook
     End Function
 
@@ -245,7 +243,6 @@ Partial Module mdlExporter
         For Each olKontakt In olKontakte
             oEintrag = TryCast(olKontakt, ContactItem)
             If oEintrag IsNot Nothing Then
-                oEintrag = olKontakt
                 FrmMain.Button1.Select()
                 System.Windows.Forms.Application.DoEvents()
                 ' Unlike the phone book export, every contact gets a list row and a sheet row,
@@ -263,7 +260,6 @@ Partial Module mdlExporter
                 LViewItem.SubItems.Add(oEintrag.MobileTelephoneNumber)
                 LViewItem.SubItems.Add(oEintrag.OtherTelephoneNumber)
                 LViewItem.SubItems.Add(oEintrag.PrimaryTelephoneNumber)
-                LViewItem = Nothing
 
                 oSheet.Cells(i, 1) = oEintrag.Title
                 oSheet.Cells(i, 2) = oEintrag.FirstName
@@ -351,7 +347,7 @@ Partial Module mdlExporter
                     Else
                         ' The date is written as culture-formatted text rather than as a date
                         ' value.
-                        oSheet.Cells(i, 58) = CStr(CDate(oEintrag.Birthday.ToString))
+                        oSheet.Cells(i, 58) = CStr(oEintrag.Birthday)
                     End If
                 Catch
                     oSheet.Cells(i, 58) = ""
@@ -365,7 +361,7 @@ Partial Module mdlExporter
                     If oEintrag.Anniversary = #1/1/4501# Then
                         oSheet.Cells(i, 63) = ""
                     Else
-                        oSheet.Cells(i, 63) = CStr(CDate(oEintrag.Anniversary.ToString))
+                        oSheet.Cells(i, 63) = CStr(oEintrag.Anniversary)
                     End If
                 Catch
                     oSheet.Cells(i, 63) = ""

@@ -21,7 +21,6 @@ Partial Module mdlExporter
 #Region "Export Programs"
 
     Function Tormedor_To_MyPortalSmart(ByVal DateiOut As String, ByVal OutputFormat As String) As Long
-        Dim x As Integer = 1
         Dim Datei As String
         Dim ResultOK As Boolean
         Tormedor_To_MyPortalSmart = 0
@@ -73,7 +72,7 @@ Partial Module mdlExporter
         Dim LineCount As Integer = 1
         Dim Line As Integer = 0
         Dim LineContainer() As String
-        Dim Title As String
+        Dim Zeile As String
         Dim ST As String = ";"  'Separator
 
         Dim fs As System.IO.StreamReader
@@ -83,12 +82,12 @@ Partial Module mdlExporter
             fs = New System.IO.StreamReader(Datei, System.Text.Encoding.Default)
             Do
                 FrmMain.Button1.Select()
-                Title = fs.ReadLine
-                If Title Is Nothing Then Exit Do
-                Title = Replace(Title, """", "")
+                Zeile = fs.ReadLine
+                If Zeile Is Nothing Then Exit Do
+                Zeile = Replace(Zeile, """", "")
                 ' A line containing a semicolon is split on semicolons; otherwise it is split on
                 ' commas.
-                If InStr(Title, ST) > 0 And ST <> "" Then LineContainer = Split(Title, ST) Else If InStr(Title, ";") > 0 Then LineContainer = Split(Title, ";") Else LineContainer = Split(Title, ",")
+                If InStr(Zeile, ST) > 0 And ST <> "" Then LineContainer = Split(Zeile, ST) Else If InStr(Zeile, ";") > 0 Then LineContainer = Split(Zeile, ";") Else LineContainer = Split(Zeile, ",")
                 ' A line with only one field ends the whole read, not just that line. A blank or
                 ' unseparated line in the middle stops the export there, and the export still
                 ' reports success.
@@ -149,7 +148,6 @@ Partial Module mdlExporter
                         OutLine = Replace(OutLine, "contact_xmppid", "")
                         OutLine = Replace(OutLine, "contact_city", "")
                         MyFile.WriteLine(OutLine)
-                        x += 1
                         FrmMain.ToolStripStatusLabel1.Text = LineCount
                         LineCount += 1
                     End If
@@ -166,7 +164,7 @@ Partial Module mdlExporter
                 ' Cancelling leaves the loop normally, so both files are closed and the contacts
                 ' written so far are reported as exported.
                 If CancelRunning Then Exit Do
-            Loop While Not Title Is Nothing
+            Loop While Not Zeile Is Nothing
             fs.Close()
             MyFile.Close()
             ' The returned count is one more than the number of contacts written. For example, 5
@@ -182,7 +180,6 @@ Partial Module mdlExporter
     End Function
 
     Function CSV_To_GoogleContacts(ByVal DateiOut As String) As Long
-        Dim x As Integer = 1
         Dim Datei As String
         Dim ResultOK As Boolean
         CSV_To_GoogleContacts = 0
@@ -220,7 +217,7 @@ Partial Module mdlExporter
         Dim LineCount As Integer = 1
         Dim Line As Integer = 0
         Dim LineContainer() As String
-        Dim Title As String
+        Dim Zeile As String
         Dim ST As String = ";"  'Separator
 
         Dim Phone1 As String
@@ -232,10 +229,10 @@ Partial Module mdlExporter
             fs = New System.IO.StreamReader(Datei, System.Text.Encoding.Default)
             Do
                 FrmMain.Button1.Select()
-                Title = fs.ReadLine
-                If Title Is Nothing Then Exit Do
-                Title = Replace(Title, """", "")
-                If InStr(Title, ST) > 0 And ST <> "" Then LineContainer = Split(Title, ST) Else If InStr(Title, ";") > 0 Then LineContainer = Split(Title, ";") Else LineContainer = Split(Title, ",")
+                Zeile = fs.ReadLine
+                If Zeile Is Nothing Then Exit Do
+                Zeile = Replace(Zeile, """", "")
+                If InStr(Zeile, ST) > 0 And ST <> "" Then LineContainer = Split(Zeile, ST) Else If InStr(Zeile, ";") > 0 Then LineContainer = Split(Zeile, ";") Else LineContainer = Split(Zeile, ",")
                 If UBound(LineContainer) <= 0 Then
                     Exit Do
                 End If
@@ -268,7 +265,6 @@ Partial Module mdlExporter
                         ",Home" & _
                         "," & Phone3
                         MyFile.WriteLine(OutLine)
-                        x += 1
                         FrmMain.ToolStripStatusLabel1.Text = LineCount
                         LineCount += 1
                     End If
@@ -281,7 +277,7 @@ Partial Module mdlExporter
                 ProgressBarValue()
 
                 If CancelRunning Then Exit Do
-            Loop While Not Title Is Nothing
+            Loop While Not Zeile Is Nothing
             fs.Close()
             MyFile.Close()
             CSV_To_GoogleContacts = LineCount
@@ -490,7 +486,7 @@ Partial Module mdlExporter
         Dim LineCount As Integer = 1
         Dim Line As Integer = 0
         Dim LineContainer() As String
-        Dim Title As String
+        Dim Zeile As String
         Dim Eintrag As String
         Dim Geschrieben As Boolean
 
@@ -498,10 +494,10 @@ Partial Module mdlExporter
         Using fs As New System.IO.StreamReader(Datei, System.Text.Encoding.Default)
             Do
                 FrmMain.Button1.Select()
-                Title = fs.ReadLine
-                If Title Is Nothing Then Exit Do
-                Title = Replace(Title, """", "")
-                If InStr(Title, ";") > 0 Then LineContainer = Split(Title, ";") Else LineContainer = Split(Title, ",")
+                Zeile = fs.ReadLine
+                If Zeile Is Nothing Then Exit Do
+                Zeile = Replace(Zeile, """", "")
+                If InStr(Zeile, ";") > 0 Then LineContainer = Split(Zeile, ";") Else LineContainer = Split(Zeile, ",")
                 If UBound(LineContainer) <= 0 Then
                     Exit Do
                 End If
