@@ -7,7 +7,7 @@ Module mdlDatabase
 
     Public Const adOpenDynamic = 2
 
-    Public Const adOpenForwordOnly = 0
+    Public Const adOpenForwardOnly = 0
 
     Public Const adOpenKeyset = 1
 
@@ -193,10 +193,8 @@ Module mdlDatabase
 
             T = F.Type
 
-            ' Codes 6, 2, 5, 4, 3 and 16 are adCurrency, adSmallInt, adDouble, adSingle, adInteger
-            ' and adTinyInt. A value that is not numeric is stored as 0, so these fields never
-            ' receive text.
-            If (T = 6) OrElse (T = 2) OrElse (T = 5) OrElse (T = 4) OrElse (T = 3) OrElse (T = 16) Then
+            ' A value that is not numeric is stored as 0, so these fields never receive text.
+            If (T = adCurrency) OrElse (T = adSmallInt) OrElse (T = adDouble) OrElse (T = adSingle) OrElse (T = adInteger) OrElse (T = adTinyInt) Then
 
                 If IsNumeric(Wert) Then
                     F.Value = Wert
@@ -205,13 +203,13 @@ Module mdlDatabase
                     F.Value = 0
                     E = "0"
                 End If
-            ElseIf (T = 11) Then
+            ElseIf (T = adBoolean) Then
 
 
                 ' E stays "" for Boolean fields, so the caller gets no display text for them.
                 F.Value = Wert
 
-            ElseIf (T = 7) Then
+            ElseIf (T = adDate) Then
 
                 If IsDate(Wert) Then
                     ' The prompt repeats until the date is no earlier than 1.1.1870 or the entry
@@ -232,7 +230,7 @@ Module mdlDatabase
                     F.Value = DBNull.Value
                     E = ""
                 End If
-            ElseIf (T = 203) Then
+            ElseIf (T = adLongVarWChar) Then
 
                 If Wert = "" Then
                     F.Value = DBNull.Value
@@ -242,7 +240,7 @@ Module mdlDatabase
                     E = F.Value
                 End If
 
-            ElseIf (T = 201) Then
+            ElseIf (T = adLongVarChar) Then
 
 
                 ' The length is turned into text before the comparison, so this is true only for
@@ -261,7 +259,7 @@ Module mdlDatabase
                     E = F.Value
                 End If
 
-            ElseIf (T = 200) OrElse (T = 202) Then
+            ElseIf (T = adVarChar) OrElse (T = adVarWChar) Then
 
 
                 If Trim((Convert.ToString(Wert).Length)) = 0 Then
@@ -335,7 +333,7 @@ Module mdlDatabase
 
         T = N.Type
 
-        If (T = 6) OrElse (T = 2) OrElse (T = 5) OrElse (T = 4) OrElse (T = 3) OrElse (T = 16) Then
+        If (T = adCurrency) OrElse (T = adSmallInt) OrElse (T = adDouble) OrElse (T = adSingle) OrElse (T = adInteger) OrElse (T = adTinyInt) Then
 
             If IsNumeric(N.Value) Then
                 AZ = N.Value
@@ -343,7 +341,7 @@ Module mdlDatabase
                 AZ = 0
             End If
 
-        ElseIf (T = 7) Then
+        ElseIf (T = adDate) Then
 
             If IsDate(N.Value) Then
 
@@ -358,7 +356,7 @@ Module mdlDatabase
             End If
 
 
-        ElseIf (T = 11) Then
+        ElseIf (T = adBoolean) Then
 
 
             AZ = N.Value
@@ -408,11 +406,7 @@ Module mdlDatabase
     ''' </summary>
     Public Function DbTableExists(TableName As String) As Boolean
 
-        Dim mydbConnectionstring As String
-
-        mydbConnectionstring = MyVorwahlDatabaseConnect
-
-        Dim myDBconn As New OleDb.OleDbConnection(mydbConnectionstring)
+        Dim myDBconn As New OleDb.OleDbConnection(MyVorwahlDatabaseConnect)
 
         Dim myCmd As New OleDb.OleDbCommand
 
