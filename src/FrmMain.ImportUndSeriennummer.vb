@@ -419,7 +419,7 @@ Partial Public Class FrmMain
 
             If System.IO.File.Exists(strFile) Then
 
-                Dim EX As String = UCase$(Get_FileExstension(strFile))
+                Dim EX As String = UCase$(Get_FileExtension(strFile))
 
                 ' Only ".CSV" falls through to the assignment below. Every other extension leaves
                 ' the result as "".

@@ -661,8 +661,8 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub CVSToMyPortalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CVSToMyPortalToolStripMenuItem.Click
-        Dim Ordner As String = ""
-        mdlExporter.CSV_To_MyPortalSmart("cst_to_myportal.csv", Ordner)
+        Dim OutputFormat As String = ""
+        mdlExporter.CSV_To_MyPortalSmart("cst_to_myportal.csv", OutputFormat)
     End Sub
 
     ''' <summary>
@@ -674,8 +674,8 @@ Partial Public Class FrmMain
 
         ColorModus = 1
 
-        HellToolStripMenuItem.Checked = IIf(ColorModus = 0, True, False)
-        DunkelToolStripMenuItem.Checked = IIf(ColorModus = 1, True, False)
+        HellToolStripMenuItem.Checked = (ColorModus = 0)
+        DunkelToolStripMenuItem.Checked = (ColorModus = 1)
 
         ' The choice is written to the INI file under Settings/ColorMode before the form is
         ' recolored, so it is stored even if recoloring fails.
@@ -694,8 +694,8 @@ Partial Public Class FrmMain
     ''' cancellation.
     ''' </summary>
     Private Sub ExportBilderToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportBilderToolStripMenuItem.Click
-        Dim bolExportFiles As Boolean = False
-        Dim bolWavesceneExport As Boolean = False
+        Dim bolFormatiere As Boolean = False
+        Dim bolSelectManuel As Boolean = False
 
         If Button1.Text = "&Export" Then
             ' Running is still True until the export call returns, so a click after a cancel
@@ -705,13 +705,13 @@ Partial Public Class FrmMain
                 Button1.Text = "Stop"
 
                 If CheckBox1.Checked Then
-                    bolExportFiles = True
+                    bolFormatiere = True
                 End If
 
                 ' The checkbox states are passed to the export as plain booleans read once at
                 ' start.
                 If CheckBox2.Checked Then
-                    bolWavesceneExport = True
+                    bolSelectManuel = True
                 End If
 
                 Running = True
@@ -721,7 +721,7 @@ Partial Public Class FrmMain
                 ToolStripStatusLabel1.Text = CStr(0)
                 Me.Cursor = Cursors.WaitCursor
 
-                mdlExporter.Export_Outlook_Bilder(bolWavesceneExport, TextBox2.Text, TextBox1.Text, ComboBox1.Text, bolExportFiles, ComboBox2.Text, ComboBox3.Text)
+                mdlExporter.Export_Outlook_Bilder(bolSelectManuel, TextBox2.Text, TextBox1.Text, ComboBox1.Text, bolFormatiere, ComboBox2.Text, ComboBox3.Text)
 
                 Running = False
                 ' Cleared after the run so that a cancel request from this run does not abort the
@@ -898,8 +898,8 @@ Partial Public Class FrmMain
 
         ColorModus = 0
 
-        HellToolStripMenuItem.Checked = IIf(ColorModus = 0, True, False)
-        DunkelToolStripMenuItem.Checked = IIf(ColorModus = 1, True, False)
+        HellToolStripMenuItem.Checked = (ColorModus = 0)
+        DunkelToolStripMenuItem.Checked = (ColorModus = 1)
 
         mdlMain.Write_INI("Settings", "ColorMode", CStr(ColorModus))
 

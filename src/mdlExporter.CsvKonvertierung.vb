@@ -43,7 +43,7 @@ Partial Module mdlExporter
         If ImportDatei = "" Then Exit Function
 
         If File.Exists(ImportDatei) Then
-            Select Case UCase(Get_FileExstension(ImportDatei))
+            Select Case UCase(Get_FileExtension(ImportDatei))
                 Case Is = ".CSV"
                 Case Is = ".XLS", Is = ".XLSX"
                     Exit Function
@@ -189,7 +189,7 @@ Partial Module mdlExporter
         If tmp_Dateiname = "" Then Exit Function
 
         If File.Exists(tmp_Dateiname) Then
-            Select Case UCase(Get_FileExstension(tmp_Dateiname))
+            Select Case UCase(Get_FileExtension(tmp_Dateiname))
                 Case Is = ".CSV"
                 Case Is = ".XLS", Is = ".XLSX"
                     Exit Function
@@ -362,7 +362,7 @@ Partial Module mdlExporter
         If tmp_Dateiname = "" Then Exit Function
 
         If File.Exists(tmp_Dateiname) Then
-            Select Case UCase(Get_FileExstension(tmp_Dateiname))
+            Select Case UCase(Get_FileExtension(tmp_Dateiname))
                 Case Is = ".CSV"
                 Case Is = ".XLS", Is = ".XLSX"
                     Exit Function

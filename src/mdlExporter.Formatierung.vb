@@ -315,7 +315,6 @@ Partial Module mdlExporter
     End Sub
     Public Function Formatiere_OutlookKontakt(olKontakt As Object, OutputFormat As String) As String
         Dim olCompany As String, vVorname As String, vNachname As String
-        Dim Result As String
 
         ' Each property is read in its own Try, so one failing late-bound read blanks only that
         ' field.
@@ -338,9 +337,7 @@ Partial Module mdlExporter
 
         ' "&" is removed after the name is built, so it is stripped from company and personal
         ' names alike.
-        Result = Replace(Trim(Create_KundenName(OutputFormat, olCompany, vVorname, vNachname)), "&", "")
-
-        Formatiere_OutlookKontakt = Result
+        Formatiere_OutlookKontakt = Replace(Trim(Create_KundenName(OutputFormat, olCompany, vVorname, vNachname)), "&", "")
     End Function
     Public Function FormatTeilnehmer(ByVal MyValue As String) As String
         MyValue = Replace(MyValue, ",", "_")

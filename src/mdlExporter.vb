@@ -37,7 +37,7 @@ Partial Module mdlExporter
         If Datei = "" Then Exit Function
         If File.Exists(Datei) Then
             ' Only a .csv file goes on to the export.
-            Select Case UCase(Get_FileExstension(Datei))
+            Select Case UCase(Get_FileExtension(Datei))
                 Case ".CSV"
                 Case ".XLS"
                     Exit Function
@@ -193,7 +193,7 @@ Partial Module mdlExporter
         Datei = FrmMain.OpenFileDialog1.FileName
         If Datei = "" Then Exit Function
         If File.Exists(Datei) Then
-            Select Case UCase(Get_FileExstension(Datei))
+            Select Case UCase(Get_FileExtension(Datei))
                 Case ".CSV"
                 Case ".XLS"
                     Exit Function
@@ -305,7 +305,7 @@ Partial Module mdlExporter
         Datei = FrmMain.OpenFileDialog1.FileName
         If Datei = "" Then Exit Function
         If File.Exists(Datei) Then
-            Select Case UCase(Get_FileExstension(Datei))
+            Select Case UCase(Get_FileExtension(Datei))
                 Case ".CSV"
                 Case ".XLS"
                     Exit Function

@@ -218,24 +218,22 @@ Module mdlMain
         Return ""
     End Function
 
-    Public Function Get_FileExstension(ByVal PfadZurDatei As String) As String
+    Public Function Get_FileExtension(ByVal PfadZurDatei As String) As String
 
-        Dim datei = New FileInfo(PfadZurDatei)
-        Dim MyStr = datei.Extension
-        Get_FileExstension = MyStr
+        Get_FileExtension = New FileInfo(PfadZurDatei).Extension
     End Function
 
     Public Function GetDriveSerialNumber(drive As String) As String
-        Dim strDriverPath As String = System.IO.Path.GetPathRoot(drive)
+        Dim strDrivePath As String = System.IO.Path.GetPathRoot(drive)
         Dim SerialNumber As String = ""
         Try
 
             ' GetPathRoot gives "C:\" for "C:\data"; dropping the backslash yields "C:", the form
             ' of Win32_LogicalDisk.Name.
-            strDriverPath = Replace(strDriverPath, "\", String.Empty)
+            strDrivePath = Replace(strDrivePath, "\", String.Empty)
             ' A quote in the name would end the WQL string literal, so it is escaped.
-            strDriverPath = Replace(strDriverPath, "'", "\'")
-            Using search As New ManagementObjectSearcher("SELECT VolumeSerialNumber FROM Win32_LogicalDisk Where Name = '" & strDriverPath & "'")
+            strDrivePath = Replace(strDrivePath, "'", "\'")
+            Using search As New ManagementObjectSearcher("SELECT VolumeSerialNumber FROM Win32_LogicalDisk Where Name = '" & strDrivePath & "'")
                 Using results As ManagementObjectCollection = search.Get()
                     For Each wmi As ManagementObject In results
                         SerialNumber = wmi.Item("VolumeSerialNumber")
@@ -335,16 +333,16 @@ Module mdlMain
     End Function
 
     Public Function Get_InI(lpAppName As String, lpKeyName As String, LPDefault As String) As String
-        Dim Test As INIDatei
-        Test = New INIDatei
+        Dim Ini As INIDatei
+        Ini = New INIDatei
         ' Get_InI and Write_INI choose the path the same way, so a value written is read back from
         ' the same file.
         If DesktopVersion = True Then
-            Test.Pfad = IniFileName
+            Ini.Pfad = IniFileName
         Else
-            Test.Pfad = IniFileNameUser
+            Ini.Pfad = IniFileNameUser
         End If
-        Get_InI = Test.WertLesen(lpAppName, lpKeyName, LPDefault, 1024)
+        Get_InI = Ini.WertLesen(lpAppName, lpKeyName, LPDefault, 1024)
 
     End Function
 
@@ -372,29 +370,29 @@ Module mdlMain
     End Sub
 
     Public Function Get_InI_Master(lpAppName As String, lpKeyName As String, LPDefault As String) As String
-        Dim Test As INIDatei
-        Test = New INIDatei
-        Test.Pfad = MasterIniFileName
-        Get_InI_Master = Test.WertLesen(lpAppName, lpKeyName, LPDefault, 1024)
+        Dim Ini As INIDatei
+        Ini = New INIDatei
+        Ini.Pfad = MasterIniFileName
+        Get_InI_Master = Ini.WertLesen(lpAppName, lpKeyName, LPDefault, 1024)
     End Function
 
     Public Sub Write_INI(Abschnitt As String, Eintrag As String, Wert As String)
-        Dim Test As INIDatei
-        Test = New INIDatei
+        Dim Ini As INIDatei
+        Ini = New INIDatei
         If DesktopVersion = True Then
-            Test.Pfad = IniFileName
+            Ini.Pfad = IniFileName
         Else
-            Test.Pfad = IniFileNameUser
+            Ini.Pfad = IniFileNameUser
         End If
-        Test.WertSchreiben(Abschnitt, Eintrag, Wert)
+        Ini.WertSchreiben(Abschnitt, Eintrag, Wert)
 
     End Sub
 
     Public Sub Write_INI_Master(Abschnitt As String, Eintrag As String, Wert As String)
-        Dim Test As INIDatei = New INIDatei With {
+        Dim Ini As INIDatei = New INIDatei With {
             .Pfad = MasterIniFileName
         }
-        Test.WertSchreiben(Abschnitt, Eintrag, Wert)
+        Ini.WertSchreiben(Abschnitt, Eintrag, Wert)
 
     End Sub
 
