@@ -95,9 +95,9 @@ Partial Module mdlExporter
                         ' Only MalformedLineException is caught per line. A row with fewer than 6
                         ' fields throws IndexOutOfRangeException here, which reaches the outer
                         ' catch and ends the whole import with -1.
-                        tmp_phone_business = Trim(OnlyNumbers(currentRow(2).ToString))
-                        tmp_phone_business2 = Trim(OnlyNumbers(currentRow(3).ToString))
-                        tmp_phone_mobile = Trim(OnlyNumbers(currentRow(4).ToString))
+                        tmp_phone_business = Trim(OnlyNumbers(currentRow(2)))
+                        tmp_phone_business2 = Trim(OnlyNumbers(currentRow(3)))
+                        tmp_phone_mobile = Trim(OnlyNumbers(currentRow(4)))
                         tmp_phone_private = ""
 
                         ' A + left by the number filter becomes the prefix 00; for example, +4930
@@ -111,10 +111,10 @@ Partial Module mdlExporter
 
                         ' Keeps commas out of the name fields: they are removed from the first
                         ' name and turned into spaces in the last name.
-                        tmp_firstname = Replace(currentRow(0).ToString, ",", "")
-                        tmp_lastname = Replace(currentRow(1).ToString, ",", " ")
+                        tmp_firstname = Replace(currentRow(0), ",", "")
+                        tmp_lastname = Replace(currentRow(1), ",", " ")
                         tmp_company = ""
-                        tmp_email = currentRow(5).ToString
+                        tmp_email = currentRow(5)
 
                         ' Rows with no business, second business or mobile number are skipped and
                         ' take no customer_id, so ids stay consecutive from 1.
@@ -278,29 +278,29 @@ Partial Module mdlExporter
                         ' A data line with fewer than 18 fields makes these indexes throw. The
                         ' catch below then ends the whole export with -1 instead of skipping the
                         ' line.
-                        tmpstr_Telefonnummer_geschäftlich = Trim(OnlyNumbers(Felder(8).ToString))
-                        tmpstr_Telefonnummer_privat = Trim(OnlyNumbers(Felder(13).ToString))
-                        tmpstr_Telefonnummer_mobil = Trim(OnlyNumbers(Felder(17).ToString))
+                        tmpstr_Telefonnummer_geschäftlich = Trim(OnlyNumbers(Felder(8)))
+                        tmpstr_Telefonnummer_privat = Trim(OnlyNumbers(Felder(13)))
+                        tmpstr_Telefonnummer_mobil = Trim(OnlyNumbers(Felder(17)))
                         If tmpstr_Telefonnummer_geschäftlich <> "" Or tmpstr_Telefonnummer_privat <> "" Or tmpstr_Telefonnummer_mobil <> "" Then
                             tmpstr_myline = tmpstr_myline & tmp_dateinummer
                             tmpstr_myline = tmpstr_myline & ";"
                             ' The first-name column stays empty. First and last name go together
                             ' into the next column, cut to 16 characters.
-                            tmpstr_myline = tmpstr_myline & ";" & MyLeft(Trim(Felder(3).ToString & " " & Felder(4).ToString), 16)
+                            tmpstr_myline = tmpstr_myline & ";" & MyLeft(Trim(Felder(3) & " " & Felder(4)), 16)
                             tmpstr_myline = tmpstr_myline & ";" & tmpstr_Telefonnummer_geschäftlich
                             tmpstr_myline = tmpstr_myline & ";" & tmpstr_Telefonnummer_mobil
                             tmpstr_myline = tmpstr_myline & ";" & tmpstr_Telefonnummer_privat
-                            tmpstr_myline = tmpstr_myline & ";" & Trim(Felder(6).ToString)
+                            tmpstr_myline = tmpstr_myline & ";" & Trim(Felder(6))
 
                             tmp_myStreamWriter.WriteLine(tmpstr_myline)
 
                             tmp_item = frmMain.ListView1.Items.Add(tmp_Linecounter)
                             tmp_item.SubItems.Add(tmp_dateinummer)
-                            tmp_item.SubItems.Add(MyLeft(Trim(Felder(3).ToString & " " & Felder(4).ToString), 16))
+                            tmp_item.SubItems.Add(MyLeft(Trim(Felder(3) & " " & Felder(4)), 16))
                             tmp_item.SubItems.Add(tmpstr_Telefonnummer_geschäftlich)
                             tmp_item.SubItems.Add(tmpstr_Telefonnummer_privat)
                             tmp_item.SubItems.Add(tmpstr_Telefonnummer_mobil)
-                            tmp_item.SubItems.Add(Trim(Felder(6).ToString))
+                            tmp_item.SubItems.Add(Trim(Felder(6)))
 
                             tmp_dateinummer = tmp_dateinummer + 1
                             frmMain.ToolStripStatusLabel1.Text = tmp_Linecounter
@@ -440,15 +440,15 @@ Partial Module mdlExporter
                     If tmp_Datasetcounter > 0 Then ' Erste Zeile enthält den Header
                         ' Same column indexes as the MyPortal export. A line with fewer than 18
                         ' fields ends the export with -1.
-                        tmpstr_Telefonnummer_geschäftlich = Trim(OnlyNumbers(Felder(8).ToString))
-                        tmpstr_Telefonnummer_privat = Trim(OnlyNumbers(Felder(13).ToString))
-                        tmpstr_Telefonnummer_mobil = Trim(OnlyNumbers(Felder(17).ToString))
+                        tmpstr_Telefonnummer_geschäftlich = Trim(OnlyNumbers(Felder(8)))
+                        tmpstr_Telefonnummer_privat = Trim(OnlyNumbers(Felder(13)))
+                        tmpstr_Telefonnummer_mobil = Trim(OnlyNumbers(Felder(17)))
 
                         tmpstr_Telefonnummer_geschäftlich = Replace(tmpstr_Telefonnummer_geschäftlich, "+", "00")
                         tmpstr_Telefonnummer_privat = Replace(tmpstr_Telefonnummer_privat, "+", "00")
                         tmpstr_Telefonnummer_mobil = Replace(tmpstr_Telefonnummer_mobil, "+", "00")
 
-                        tmp_Name = Trim(Felder(3).ToString & " " & Felder(4).ToString)
+                        tmp_Name = Trim(Felder(3) & " " & Felder(4))
                         If tmpstr_Telefonnummer_geschäftlich <> "" Then
                             tmp_Count = Len(Extension2)
                             ' The name is cut so that name plus suffix fits in 16 characters; for

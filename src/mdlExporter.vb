@@ -109,10 +109,10 @@ Partial Module mdlExporter
                     ' Rows need at least 18 fields, because index 17 is read. A shorter data row
                     ' throws, and the Catch then ends the export with the open-file error and
                     ' returns -1.
-                    Dim Phone1 As String = Trim(OnlyNumbers(LineContainer(8).ToString))
-                    Dim Phone2 As String = Trim(OnlyNumbers(LineContainer(13).ToString))
-                    Dim Phone3 As String = Trim(OnlyNumbers(LineContainer(17).ToString))
-                    Dim Phone4 As String = Trim(OnlyNumbers(LineContainer(7).ToString))
+                    Dim Phone1 As String = Trim(OnlyNumbers(LineContainer(8)))
+                    Dim Phone2 As String = Trim(OnlyNumbers(LineContainer(13)))
+                    Dim Phone3 As String = Trim(OnlyNumbers(LineContainer(17)))
+                    Dim Phone4 As String = Trim(OnlyNumbers(LineContainer(7)))
                     Phone1 = Get_Telefonnumber(Phone1, False, OutputFormat, True, False)
                     Phone2 = Get_Telefonnumber(Phone2, False, OutputFormat, True, False)
                     Phone3 = Get_Telefonnumber(Phone3, False, OutputFormat, True, False)
@@ -122,11 +122,11 @@ Partial Module mdlExporter
                     If Phone1 <> "" Or Phone2 <> "" Or Phone3 <> "" Then
                         ' Each field name occurs once in the template, and none is part of
                         ' another, so each Replace fills exactly its own column.
-                        OutLine = Replace(OutLine, "contact_title", MyLeft(Trim(LineContainer(1).ToString), 16))                                    'Title
-                        OutLine = Replace(OutLine, "contact_firstname", MyLeft(Trim(LineContainer(10).ToString), 16))                               '"Vorname"
-                        OutLine = Replace(OutLine, "contact_surname", MyLeft(Trim(LineContainer(11).ToString), 16))                                 '"Name"
+                        OutLine = Replace(OutLine, "contact_title", MyLeft(Trim(LineContainer(1)), 16))                                    'Title
+                        OutLine = Replace(OutLine, "contact_firstname", MyLeft(Trim(LineContainer(10)), 16))                               '"Vorname"
+                        OutLine = Replace(OutLine, "contact_surname", MyLeft(Trim(LineContainer(11)), 16))                                 '"Name"
                         ' The company is columns 3 and 4 joined with a space.
-                        OutLine = Replace(OutLine, "contact_company", MyLeft(Trim(LineContainer(3).ToString & " " & LineContainer(4).ToString), 16))  '"Firma"
+                        OutLine = Replace(OutLine, "contact_company", MyLeft(Trim(LineContainer(3) & " " & LineContainer(4)), 16))  '"Firma"
                         OutLine = Replace(OutLine, "contact_address_1", "")
                         OutLine = Replace(OutLine, "contact_address_2", "")
                         OutLine = Replace(OutLine, "contact_address_3", "")
@@ -134,7 +134,7 @@ Partial Module mdlExporter
                         OutLine = Replace(OutLine, "contact_country", "")
                         OutLine = Replace(OutLine, "contact_postcode", "")
                         OutLine = Replace(OutLine, "contact_phone_extension", "")
-                        OutLine = Replace(OutLine, "contact_email", Trim(LineContainer(6).ToString))                                                'Email 1
+                        OutLine = Replace(OutLine, "contact_email", Trim(LineContainer(6)))                                                'Email 1
                         OutLine = Replace(OutLine, "contact_phone_assistant", "")
                         OutLine = Replace(OutLine, "contact_phone_business_1", Phone3)
                         OutLine = Replace(OutLine, "contact_phone_business_2", "")
@@ -239,12 +239,12 @@ Partial Module mdlExporter
 
                 If Line > 0 Then
                     ' Rows need at least 4 fields, because index 3 is read.
-                    Phone1 = Trim(OnlyNumbers(LineContainer(2).ToString))
-                    Phone2 = Trim(OnlyNumbers(LineContainer(3).ToString))
+                    Phone1 = Trim(OnlyNumbers(LineContainer(2)))
+                    Phone2 = Trim(OnlyNumbers(LineContainer(3)))
                     Phone3 = ""
-                    Dim name As String = Trim(LineContainer(0).ToString & " " & LineContainer(1).ToString)
-                    Dim first As String = LineContainer(1).ToString
-                    Dim last As String = LineContainer(0).ToString
+                    Dim name As String = Trim(LineContainer(0) & " " & LineContainer(1))
+                    Dim first As String = LineContainer(1)
+                    Dim last As String = LineContainer(0)
                     Dim Notizen As String = ""
 
                     ' Phone3 is always empty here, so a row is written only if it has a work or
@@ -346,16 +346,16 @@ Partial Module mdlExporter
                 While Not MyReader.EndOfData
                     Try
                         currentRow = MyReader.ReadFields()
-                        ToNummer1 = Trim(OnlyNumbers(currentRow(2).ToString))   '"Geschäftlich"
-                        ToNummer2 = Trim(OnlyNumbers(currentRow(3).ToString))   '"Mobiltelefon"
-                        ToNummer3 = Trim(OnlyNumbers(currentRow(4).ToString))   '"Privat"
+                        ToNummer1 = Trim(OnlyNumbers(currentRow(2)))   '"Geschäftlich"
+                        ToNummer2 = Trim(OnlyNumbers(currentRow(3)))   '"Mobiltelefon"
+                        ToNummer3 = Trim(OnlyNumbers(currentRow(4)))   '"Privat"
                         ' A leading "+" becomes the "00" international prefix. For example, "+12"
                         ' becomes "0012".
                         ToNummer1 = Replace(ToNummer1, "+", "00")
                         ToNummer2 = Replace(ToNummer2, "+", "00")
                         ToNummer3 = Replace(ToNummer3, "+", "00")
 
-                        Name = Trim(currentRow(0).ToString & " " & currentRow(1).ToString)
+                        Name = Trim(currentRow(0) & " " & currentRow(1))
                         If ToNummer1 <> "" Then
                             len1 = Len(Extension2)
                             ' The short name is at most 16 characters, with the suffix counted in.
