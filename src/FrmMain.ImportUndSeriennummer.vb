@@ -10,7 +10,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Function Read_File_ASCII(frm As FrmFields, olKontaktordner As Outlook.MAPIFolder, FilePath As String) As Integer
 
-        Dim Text1 As String
+        Dim Zeile As String
         Dim Rec() As String
 
         Dim n As Integer = 1
@@ -37,23 +37,23 @@ Partial Public Class FrmMain
             Do
                 Button1.Select()
 
-                Text1 = file.ReadLine
-                If Text1 Is Nothing Then
+                Zeile = file.ReadLine
+                If Zeile Is Nothing Then
                     Exit Do
                 End If
 
                 ' All double quotes are dropped before splitting, so a delimiter inside a quoted
                 ' field still splits that field.
-                Text1 = Replace$(Text1, Chr(34), "", 1, -1)
+                Zeile = Replace$(Zeile, Chr(34), "", 1, -1)
 
                 ' The delimiter is chosen line by line. The chosen one is used only when it is
                 ' non-empty and present, otherwise ";" if present, otherwise ",".
-                If (InStr(Text1, Delimiter) > 0) And (Delimiter <> "") Then
-                    Rec = Split(Text1, Delimiter)
-                ElseIf (InStr(Text1, ";") > 0) Then
-                    Rec = Split(Text1, ";")
+                If (InStr(Zeile, Delimiter) > 0) And (Delimiter <> "") Then
+                    Rec = Split(Zeile, Delimiter)
+                ElseIf (InStr(Zeile, ";") > 0) Then
+                    Rec = Split(Zeile, ";")
                 Else
-                    Rec = Split(Text1, ",")
+                    Rec = Split(Zeile, ",")
                 End If
 
                 nFieldsCount = UBound(Rec)
@@ -81,7 +81,7 @@ Partial Public Class FrmMain
                     Exit Do
                 End If
 
-            Loop Until Text1 Is Nothing
+            Loop Until Zeile Is Nothing
 
             file.Close()
 
@@ -102,7 +102,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Function Read_File_Default(frm As FrmFields, olKontaktordner As Outlook.MAPIFolder, FilePath As String) As Integer
 
-        Dim Text1 As String
+        Dim Zeile As String
         Dim Rec() As String
 
         Dim n As Integer = 1
@@ -126,19 +126,19 @@ Partial Public Class FrmMain
             Do
                 Button1.Select()
 
-                Text1 = file.ReadLine
-                If Text1 Is Nothing Then
+                Zeile = file.ReadLine
+                If Zeile Is Nothing Then
                     Exit Do
                 End If
 
-                Text1 = Replace$(Text1, Chr(34), "", 1, -1)
+                Zeile = Replace$(Zeile, Chr(34), "", 1, -1)
 
-                If (InStr(Text1, Delimiter) > 0) And (Delimiter <> "") Then
-                    Rec = Split(Text1, Delimiter)
-                ElseIf (InStr(Text1, ";") > 0) Then
-                    Rec = Split(Text1, ";")
+                If (InStr(Zeile, Delimiter) > 0) And (Delimiter <> "") Then
+                    Rec = Split(Zeile, Delimiter)
+                ElseIf (InStr(Zeile, ";") > 0) Then
+                    Rec = Split(Zeile, ";")
                 Else
-                    Rec = Split(Text1, ",")
+                    Rec = Split(Zeile, ",")
                 End If
 
                 nFieldsCount = UBound(Rec)
@@ -162,7 +162,7 @@ Partial Public Class FrmMain
                     Exit Do
                 End If
 
-            Loop Until Text1 Is Nothing
+            Loop Until Zeile Is Nothing
 
             file.Close()
 
@@ -180,7 +180,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Function Read_File_Unicode(frm As FrmFields, olKontaktordner As Outlook.MAPIFolder, FilePath As String) As Integer
 
-        Dim Text1 As String
+        Dim Zeile As String
         Dim Rec() As String
 
         Dim n As Integer = 1
@@ -203,19 +203,19 @@ Partial Public Class FrmMain
             Do
                 Button1.Select()
 
-                Text1 = file.ReadLine
-                If Text1 Is Nothing Then
+                Zeile = file.ReadLine
+                If Zeile Is Nothing Then
                     Exit Do
                 End If
 
-                Text1 = Replace$(Text1, Chr(34), "", 1, -1)
+                Zeile = Replace$(Zeile, Chr(34), "", 1, -1)
 
-                If (InStr(Text1, Delimiter) > 0) And (Delimiter <> "") Then
-                    Rec = Split(Text1, Delimiter)
-                ElseIf (InStr(Text1, ";") > 0) Then
-                    Rec = Split(Text1, ";")
+                If (InStr(Zeile, Delimiter) > 0) And (Delimiter <> "") Then
+                    Rec = Split(Zeile, Delimiter)
+                ElseIf (InStr(Zeile, ";") > 0) Then
+                    Rec = Split(Zeile, ";")
                 Else
-                    Rec = Split(Text1, ",")
+                    Rec = Split(Zeile, ",")
                 End If
 
                 nFieldsCount = UBound(Rec)
@@ -239,7 +239,7 @@ Partial Public Class FrmMain
                     Exit Do
                 End If
 
-            Loop Until Text1 Is Nothing
+            Loop Until Zeile Is Nothing
 
             file.Close()
 
@@ -258,7 +258,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Function Read_File_UTF8(frm As FrmFields, olKontaktordner As Outlook.MAPIFolder, FilePath As String) As Integer
 
-        Dim Text1 As String
+        Dim Zeile As String
         Dim Rec() As String
 
         Dim n As Integer = 1
@@ -281,19 +281,19 @@ Partial Public Class FrmMain
             Do
                 Button1.Select()
 
-                Text1 = file.ReadLine
-                If Text1 Is Nothing Then
+                Zeile = file.ReadLine
+                If Zeile Is Nothing Then
                     Exit Do
                 End If
 
-                Text1 = Replace$(Text1, Chr(34), "", 1, -1)
+                Zeile = Replace$(Zeile, Chr(34), "", 1, -1)
 
-                If (InStr(Text1, Delimiter) > 0) And (Delimiter <> "") Then
-                    Rec = Split(Text1, Delimiter)
-                ElseIf (InStr(Text1, ";") > 0) Then
-                    Rec = Split(Text1, ";")
+                If (InStr(Zeile, Delimiter) > 0) And (Delimiter <> "") Then
+                    Rec = Split(Zeile, Delimiter)
+                ElseIf (InStr(Zeile, ";") > 0) Then
+                    Rec = Split(Zeile, ";")
                 Else
-                    Rec = Split(Text1, ",")
+                    Rec = Split(Zeile, ",")
                 End If
 
                 nFieldsCount = UBound(Rec)
@@ -318,7 +318,7 @@ Partial Public Class FrmMain
                 End If
 
 
-            Loop Until Text1 Is Nothing
+            Loop Until Zeile Is Nothing
 
             file.Close()
 

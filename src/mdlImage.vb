@@ -132,9 +132,7 @@ Module mdlImage
 
         ' Convert byte[] to Image
         ms.Write(imageBytes, 0, imageBytes.Length)
-        Dim _Image As System.Drawing.Image = System.Drawing.Image.FromStream(ms, True)
-
-        Return _Image
+        Return System.Drawing.Image.FromStream(ms, True)
 
     End Function
 
